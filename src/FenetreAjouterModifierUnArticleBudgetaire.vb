@@ -560,11 +560,11 @@ Public Class FenetreAjouterModifierUnArticleBudgetaire
                 Call Modifier_Un_Article_Budgetaire(Un_Article_Budgetaire_charger)
                 ' The form is disposed right after the call, so anything that must still read its
                 ' controls has to run before this line.
-                Me.Dispose()
+                Me.Close()
             Else ' si l'operation est ajouter on appel la routine ajout
                 ''''''''''''''''''''''''''''''''''''''''''''''''''ajout d'une entre dans le tableau articles budgetaire''''''''''''''''''''''''''''''''''''''''''''
                 Call Ajouter_Un_Article_Budgetaire(Un_Article_Budgetaire_charger)
-                Me.Dispose()
+                Me.Close()
             End If
 
         End If
@@ -573,7 +573,7 @@ Public Class FenetreAjouterModifierUnArticleBudgetaire
     '#######################################################################################################################################################################################
     'en appuyant le bouton annuler on ferme'
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     '#######################################################################################################################################################################################
 

@@ -304,13 +304,13 @@ Public Class FenetreAjouterModifierUnBudget
 
                     Operations_Sur_Tableau_Budgets.Modifier_Un_Budget(Budget)
                     ' Dispose closes the dialog. Nothing may touch its controls after this line.
-                    Me.Dispose()
+                    Me.Close()
 
 
                 Else
 
                     Operations_Sur_Tableau_Budgets.Ajouter_Un_Budget(Budget)
-                    Me.Dispose()
+                    Me.Close()
 
                 End If
 
@@ -320,7 +320,7 @@ Public Class FenetreAjouterModifierUnBudget
 
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
 
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>

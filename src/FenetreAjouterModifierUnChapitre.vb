@@ -165,7 +165,7 @@ Public Class FenetreAjouterModifierUnChapitre
             '********************************************
             '****************RECENSER TOUT LE DICTIONAIRE****************
             '********************************************
-            info.a = ZoneTexteChapitre.Text
+            info.Chapitre = ZoneTexteChapitre.Text
             info.Codification = ZoneTexteCodification.Text
             info.ID_Minister = EtiquetteID_Minister.Text
             info.ID_Section = EtiquetteID_Section.Text
@@ -180,18 +180,18 @@ Public Class FenetreAjouterModifierUnChapitre
                 Modifier_Un_Chapitre(info)
                 ' The window is disposed only after the save call returns. An exception there
                 ' leaves it open.
-                Dispose()
+                Close()
             Else
                 '********************************************
                 '****************Si qui va pas l'ajouter dans une dictionnaire****************
                 '********************************************
                 Ajouter_Un_Chapitre(info)
-                Dispose()
+                Close()
             End If
         End If
     End Sub
     Private Sub BoutonAnnuler_Click(sender As System.Object, e As System.EventArgs) Handles BoutonAnnuler.Click
-        Dispose()
+        Close()
     End Sub
     ''' <summary>
     ''' This handler is bound through Handles Me.FormClosed, so it runs when this window closes,

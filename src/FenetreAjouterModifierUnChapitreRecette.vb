@@ -472,7 +472,7 @@ Public Class FenetreAjouterModifierUnChapitreRecette
 
             ' All five fields are copied as text straight from the controls.
             ChapitreRecette.Codification = ZoneTexteCodification.Text
-            ChapitreRecette.Titre = ZoneTexteChapitreRecette.Text
+            ChapitreRecette.ChapitreRecette = ZoneTexteChapitreRecette.Text
             ChapitreRecette.ID_ArticleBudgetaire = EtiquetteID_Article.Text
             ChapitreRecette.ID_Minister = EtiquetteID_Minister.Text
             ChapitreRecette.Identification = EtiquetteIdentification.Text
@@ -484,10 +484,10 @@ Public Class FenetreAjouterModifierUnChapitreRecette
                 Modifier_Un_Chapitre_Recette(ChapitreRecette)
                 ' The window is released right after the write. Anything the caller needs must
                 ' come from the saved record, not from these controls.
-                Dispose()
+                Close()
             Else
                 Ajouter_Un_Chapitre_Recette(ChapitreRecette)
-                Dispose()
+                Close()
 
             End If
         End If
@@ -496,7 +496,7 @@ Public Class FenetreAjouterModifierUnChapitreRecette
     Private Sub BoutonAnnuler_Click(sender As Object, e As EventArgs) Handles BoutonAnnuler.Click
 
         ' Cancelling releases the window without writing anything.
-        Dispose()
+        Close()
 
     End Sub
 

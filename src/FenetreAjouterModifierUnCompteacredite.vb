@@ -205,10 +205,10 @@ Public Class FenetreAjouterModifierUnCompteacredite
             ' cannot tell a save from a cancel.
             If Drapeau_Index_Trouver = ok Then
                 Modifier_Un_Compte_a_credite(Contenu_a_manipuler)
-                Me.Dispose()
+                Me.Close()
             Else
                 Ajouter_Un_Compte_a_credite(Contenu_a_manipuler)
-                Me.Dispose()
+                Me.Close()
             End If
         End If
 
@@ -216,7 +216,7 @@ Public Class FenetreAjouterModifierUnCompteacredite
 
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
         ' Cancel discards the entries without checking them.
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub FenetreAjouterModifierUnProduitparapharmaceutique_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -438,7 +438,7 @@ Public Class FenetreAjouterModifierUnDetailBudget
                 Modifier_Un_Detail_Budget(DetailBudget)
                 ' In modification the form closes right after saving, so the totals on this form
                 ' are not updated.
-                Me.Dispose()
+                Me.Close()
             Else
 
                 Ajouter_Un_Detail_Budget(DetailBudget)
@@ -462,7 +462,7 @@ Public Class FenetreAjouterModifierUnDetailBudget
         ' d'ajout .
         'On va supprimer cette Fenetre pour revenir a la Fenetre
         'precedante.
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub FenetreAjouterModifierUnProduitparapharmaceutique_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed

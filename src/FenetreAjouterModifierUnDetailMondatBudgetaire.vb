@@ -505,7 +505,7 @@ Public Class FenetreAjouterModifierUnDetailMondatBudgetaire
             ' check below runs only when adding.
             If InStr(EtiquetteFenetre.Text, "Modifier") > 0 Then
                 Modifier_Un_Detail_Mondat_Budgetaire(DetailMondatBudgetairePourTableau)
-                Dispose()
+                Close()
             Else
                 ' Val reads only the leading number and always takes '.' as the decimal point,
                 ' whatever the regional settings. Example: with 750.00 left on the order, 800 is
@@ -529,7 +529,7 @@ Public Class FenetreAjouterModifierUnDetailMondatBudgetaire
                         EtiquetteMontantBudgetArticle.Text = ""
                         ListeZoneTexteArticles.Focus()
                     Else
-                        Dispose()
+                        Close()
                     End If
                 End If
             End If
@@ -538,7 +538,7 @@ Public Class FenetreAjouterModifierUnDetailMondatBudgetaire
     Private Sub BoutonAnnuler_Click(sender As System.Object, e As System.EventArgs) Handles BoutonAnnuler.Click
         ' Cancelling disposes the window, and so does closing it, so a caller cannot show the same
         ' instance again.
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub FenetreAjouterModifierUnProduitparapharmaceutique_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.Dispose()

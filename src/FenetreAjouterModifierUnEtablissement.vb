@@ -283,15 +283,15 @@ Public Class FenetreAjouterModifierUnEtablissement
             Modifier_Un_Etablissement(Etablissement)
             ' The form is disposed right after the save call, so nothing on it can be read once
             ' this returns.
-            Me.Dispose()
+            Me.Close()
         Else
             Ajouter_Un_Etablissement(Etablissement)
-            Me.Dispose()
+            Me.Close()
         End If
 
     End Sub
     Private Sub BoutonAnnuler_Click(sender As Object, e As EventArgs) Handles BoutonAnnuler.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Closing by the title bar also disposes the form, the same way as Cancel and Save.

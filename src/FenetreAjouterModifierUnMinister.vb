@@ -174,13 +174,13 @@ Public Class FenetreAjouterModifierUnMinister
 
                 ' The form is disposed only after a successful save. Any validation failure exits
                 ' earlier and leaves it open.
-                Me.Dispose()
+                Me.Close()
 
             Case Else
 
                 Operations_Sur_Tableau_Ministers.Ajouter_Un_Minister(Message_Ajouter_Modifier_Minister)
 
-                Me.Dispose()
+                Me.Close()
 
         End Select
 
@@ -188,7 +188,7 @@ Public Class FenetreAjouterModifierUnMinister
 
     Private Sub BoutonAnnuler_Click(sender As System.Object, e As System.EventArgs) Handles BoutonAnnuler.Click
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 

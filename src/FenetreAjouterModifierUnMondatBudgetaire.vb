@@ -381,19 +381,19 @@ Public Class FenetreAjouterModifierUnMondatBudgetaire
             Modifier_Un_Mondat_Budgetaire(MondatNouveau)
 
             ' Dispose closes and releases the form, so this instance cannot be shown again.
-            Dispose()
+            Close()
 
         Else ' Ajouter un mondat budgetaire si la fenetre est ajouter
 
             Ajouter_Un_Mondat_Budgetaire(MondatNouveau)
 
 
-            Dispose()
+            Close()
         End If
     End Sub
 
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
-        Dispose()
+        Close()
     End Sub
 
     ''' <summary>

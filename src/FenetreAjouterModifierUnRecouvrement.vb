@@ -422,10 +422,10 @@ Public Class FenetreAjouterModifierUnRecouvrement
                 Case Is > 0
                     Modifier_Un_Recouvrement(RecouvrementAr)
                     ' The window is disposed after the write, the same as in add mode.
-                    Dispose()
+                    Close()
                 Case Else
                     Ajouter_Un_Recouvrement(RecouvrementAr)
-                    Dispose()
+                    Close()
             End Select
         Else
             ' messagederreur holds the message of the last check that failed, because each failing
@@ -449,7 +449,7 @@ Public Class FenetreAjouterModifierUnRecouvrement
         End If
     End Sub
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
-        Dispose()
+        Close()
     End Sub
     ''' <summary>
     ''' Closing from the title bar also disposes the form, as Annuler does.

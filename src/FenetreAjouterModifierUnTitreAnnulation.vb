@@ -476,17 +476,17 @@ Public Class FenetreAjouterModifierUnTitreAnnulation
                 Modifier_Un_Titre_Annulation(TitreAnnulation)  'Étape 1 de 3/7 3/8
                 ' Disposing closes the window right after the write, so nothing on the form is
                 ' used afterwards.
-                Me.Dispose()
+                Me.Close()
             Else
                 Ajouter_Un_Titre_Annulation(TitreAnnulation) 'Étape 1 de 3/7 3/8
-                Me.Dispose()
+                Me.Close()
             End If
         End If
     End Sub
 
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
         ' Cancelling disposes the window without writing anything.
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>

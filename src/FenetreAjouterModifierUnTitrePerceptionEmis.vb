@@ -827,7 +827,7 @@ Public Class FenetreAjouterModifierUnTitrePerceptionEmis
             TitrePerceptionEmistre.dateTitre = CDate((ZoneTexteDateTitre.Text))
             ' CInt rounds fractional text and raises an overflow exception beyond the Int32 range.
             TitrePerceptionEmistre.Numero = CInt(ZoneTexteNumero.Text)
-            TitrePerceptionEmistre.Titre = ZoneTexteTitrePerceptionEmis.Text
+            TitrePerceptionEmistre.TitrePerceptionEmis = ZoneTexteTitrePerceptionEmis.Text
             ' Identifiers are copied as the label text strings, not as numbers.
             TitrePerceptionEmistre.ID_Etablissement = EtiquetteID_Etablissement.Text
             TitrePerceptionEmistre.ID_ChapitreRecette = EtiquetteID_ChapitreRecette.Text
@@ -841,11 +841,11 @@ Public Class FenetreAjouterModifierUnTitrePerceptionEmis
                 Modifier_Un_Titre_Perception_Emis(TitrePerceptionEmistre)
                 ' The window is disposed right after saving, so nothing on it may be read once
                 ' this call returns.
-                Dispose()
+                Close()
             Else
                 'procedure d'enregistrement 
                 Ajouter_Un_Titre_Perception_Emis(TitrePerceptionEmistre)
-                Dispose()
+                Close()
             End If
             '*************************************************
         End If
@@ -857,7 +857,7 @@ Public Class FenetreAjouterModifierUnTitrePerceptionEmis
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
 
         ' Cancelling disposes the window without saving anything.
-        Dispose()
+        Close()
 
     End Sub
 

@@ -206,16 +206,16 @@ Public Class FenetreAjouterModifierUnUtilisateur
                 Modifier_Un_Utilisateur(TblUtilisateur)
                 ' The form is disposed right after saving, so the caller can no longer read its
                 ' controls.
-                Me.Dispose()
+                Me.Close()
             Else
                 ' Ajouter un utilisateur
                 Ajouter_Un_Utilisateur(TblUtilisateur)
-                Me.Dispose()
+                Me.Close()
             End If
         End If
     End Sub
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub FenetreAjouterModifierUnProduitparapharmaceutique_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Me.Dispose()

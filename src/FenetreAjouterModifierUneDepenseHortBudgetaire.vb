@@ -585,10 +585,10 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
                     Call Operations_Sur_Tableau_Depenses_Horts_Budgetaires.Modifier_Une_Depense_Hort_Budgetaire(ListeElementDepense)
                     ' The form is disposed only after the call returns, so the window stays open
                     ' if the call throws.
-                    Me.Dispose()
+                    Me.Close()
                 Else
                     Call Operations_Sur_Tableau_Depenses_Horts_Budgetaires.Ajouter_Une_Depense_Hort_Budgetaire(ListeElementDepense)
-                    Me.Dispose()
+                    Me.Close()
                 End If
         End Select
 
@@ -596,7 +596,7 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
 
     Private Sub BoutonAnnuler_Click(sender As Object, e As EventArgs) Handles BoutonAnnuler.Click
         ' Cancel disposes the form without saving anything.
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     '**************************************************************** PROGRAMME: fermeture de la fenetre *********************************************************************

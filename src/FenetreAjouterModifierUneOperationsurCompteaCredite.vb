@@ -749,14 +749,14 @@ Public Class FenetreAjouterModifierUneOperationsurCompteaCredite
                     Operations_Sur_Tableau_Operations_sur_Comptes_a_Credites.Modifier_Une_Operation_sur_Compte_a_Credite(L_abjet_OperationsurCompteaCredite)
 
                     ' Dispose : supprime la fenetre de ma tache
-                    Dispose()
+                    Close()
                 Else
 
                     Operations_Sur_Tableau_Operations_sur_Comptes_a_Credites.Ajouter_Une_Operation_sur_Compte_a_Credite(L_abjet_OperationsurCompteaCredite)
 
                     ' Dispose closes the window after the write. A failed check ends in the branch
                     ' above without closing, which leaves the typed values in place.
-                    Dispose()
+                    Close()
 
                 End If
 
@@ -768,7 +768,7 @@ Public Class FenetreAjouterModifierUneOperationsurCompteaCredite
     'Annuler la double demande lors du renseingnement d'une fenetre
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
         ' Nothing is written. Disposing discards every value the caller placed in the labels.
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>

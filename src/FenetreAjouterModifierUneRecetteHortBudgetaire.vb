@@ -348,11 +348,11 @@ Fenetre_ID_Rubrique_v = True And ETIQUETTE_CODIFICATION_V = True And ETIQUETTE_R
                 Operations_Sur_Tableau_Recettes_Horts_Budgetaires.Modifier_Une_Recette_Hort_Budgetaire(Recette_Hort_Budgetaire)
                 ' Disposing right after the call closes the window. The entered values are not
                 ' kept for another entry.
-                Dispose() 'Fermer fenêtre apres la modification
+                Close() 'Fermer fenêtre apres la modification
 
             Else
                 Operations_Sur_Tableau_Recettes_Horts_Budgetaires.Ajouter_Une_Recette_Hort_Budgetaire(Recette_Hort_Budgetaire)
-                Dispose() 'Fermer fenêtre apres l'ajouer
+                Close() 'Fermer fenêtre apres l'ajouer
 
             End If
 
@@ -379,7 +379,7 @@ Fenetre_ID_Rubrique_v = True And ETIQUETTE_CODIFICATION_V = True And ETIQUETTE_R
     End Sub 'Verificatin de fenetre puis enregistrer
 
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
-        Dispose()
+        Close()
     End Sub
 
     ''' <summary>

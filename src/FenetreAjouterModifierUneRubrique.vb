@@ -164,19 +164,19 @@ Public Class FenetreAjouterModifierUneRubrique
             ' adds. The designer title "Ajouter/Modifier" contains it, so add mode needs the title
             ' replaced before save.
             Modifier_Une_Rubrique(Unite_Data_Set)
-            Dispose()
+            Close()
             Exit Sub
         End If
 
         Ajouter_Une_Rubrique(Unite_Data_Set)
-        Dispose()
+        Close()
         Exit Sub
 
     End Sub
 
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
 
-        Dispose()
+        Close()
     End Sub
 
     Private Sub FenetreAjouterModifierUnProduitparapharmaceutique_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed

@@ -225,7 +225,7 @@ Public Class FenetreAjouterModifierUneSection
         Else
             ' Only the ministry ID is copied into the record. The ministry name is checked above
             ' but not stored.
-            enregistrerModifier_section.Section = ZoneTexteSection.Text
+            enregistrerModifier_section.Libelle = ZoneTexteSection.Text
             enregistrerModifier_section.Codification = ZoneTexteCodification.Text
             enregistrerModifier_section.ID_Minister = EtiquetteID_Minister.Text
             enregistrerModifier_section.Identification = EtiquetteIdentification.Text
@@ -235,10 +235,10 @@ Public Class FenetreAjouterModifierUneSection
                 Modifier_Une_Section(enregistrerModifier_section)
                 ' The form is disposed right after the save call, with no result returned to the
                 ' caller.
-                Me.Dispose()
+                Me.Close()
             Else
                 Ajouter_Une_Section(enregistrerModifier_section)
-                Me.Dispose()
+                Me.Close()
             End If
 
         End If
@@ -246,7 +246,7 @@ Public Class FenetreAjouterModifierUneSection
     End Sub
 
     Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>

@@ -180,7 +180,7 @@ Public Class FenetreConnexionUtilisateur
                 FenetreGestionBudgetEtablissementsPublics.EtiquetteId_Utilisateur.Text = Etiquetteidentification.Text
                 FenetreGestionBudgetEtablissementsPublics.EtiquetteNomUtilisateur.Text = ZoneTexteNom.Text
                 FenetreGestionBudgetEtablissementsPublics.EtiquettePrenomUtilisateur.Text = ZoneTextePrenom.Text
-                Dispose()
+                Close()
             End If
 
         End If

@@ -167,7 +167,7 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
             ' The chapter loaded for the text boxes comes from column 2 of the titles grid, while
             ' the selection above uses the loaded title's chapter ID.
             Charger_Un_Chapitre_Recette(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 2))
-            FenetreAjouterModifierUnTitrePerceptionEmis.ListeZoneTexteChapitresRecettes.Text = ChapitreRecetteCharger.Description
+            FenetreAjouterModifierUnTitrePerceptionEmis.ListeZoneTexteChapitresRecettes.Text = ChapitreRecetteCharger.ChapitreRecette
             FenetreAjouterModifierUnTitrePerceptionEmis.ListeZoneTexteID_ChapitresRecettes.Text = ChapitreRecetteCharger.Identification
             FenetreAjouterModifierUnTitrePerceptionEmis.ShowDialog()
         End If
@@ -197,14 +197,14 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
             ' The title is loaded again so that TitrePerceptionEmisCharger holds the selected
             ' title before its fields are read on the next lines.
             Charger_Un_Titre_Perception_Emis(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0))
-            FenetreAjouterModifierUnRecouvrement.ListeZoneTexteTitresPerceptionsEmis.Text = TitrePerceptionEmisCharger.Objet
+            FenetreAjouterModifierUnRecouvrement.ListeZoneTexteTitresPerceptionsEmis.Text = TitrePerceptionEmisCharger.TitrePerceptionEmis
             FenetreAjouterModifierUnRecouvrement.ListeZoneTexteID_TitresPerceptionsEmis.Text = TitrePerceptionEmisCharger.Identification
             Selection_Un_Chapitre_Recette_Mixte(TitrePerceptionEmisCharger.ID_ChapitreRecette, FenetreAjouterModifierUnRecouvrement)
             ' ChapitreRecetteCharger is filled by this call and must be loaded before its
             ' identification and description are copied.
             Charger_Un_Chapitre_Recette(TitrePerceptionEmisCharger.ID_ChapitreRecette)
             FenetreAjouterModifierUnRecouvrement.ListeZoneTexteID_ChapitresRecettes.Text = ChapitreRecetteCharger.Identification
-            FenetreAjouterModifierUnRecouvrement.ListeZoneTexteChapitresRecettes.Text = ChapitreRecetteCharger.Description
+            FenetreAjouterModifierUnRecouvrement.ListeZoneTexteChapitresRecettes.Text = ChapitreRecetteCharger.ChapitreRecette
             FenetreAjouterModifierUnRecouvrement.ShowDialog()
         End If
     End Sub

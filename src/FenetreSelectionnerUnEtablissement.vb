@@ -411,14 +411,14 @@ Public Class FenetreSelectionnerUnEtablissement
                 Operations_Sur_Tableau_Ministers.Selection_Un_Minister_Mixte(EtiquetteId_Minister.Text, FenetreGestionBudgetEtablissementsPublics)
                 ' Disposing closes the form. The next use of the form's default instance builds a
                 ' new one, which runs Load again and refills the lists.
-                Me.Dispose()
+                Me.Close()
 
             Else
 
                 Operations_Sur_Tableau_Etablissements.Selection_Un_Etablissement_Mixte(EtiquetteIdentification.Text, FenetreGestionBudgetEtablissementsPublics)
                 Operations_Sur_Tableau_Ministers.Selection_Un_Minister_Mixte(EtiquetteId_Minister.Text, FenetreGestionBudgetEtablissementsPublics)
                 FenetreGestionBudgetEtablissementsPublics.EtiquetteAnneGestion.Text = ListeZoneTexteAnneGestion.Text
-                Me.Dispose()
+                Me.Close()
 
             End If
 
@@ -427,7 +427,7 @@ Public Class FenetreSelectionnerUnEtablissement
 
     End Sub
     Private Sub BoutonAnnuler_Click(sender As Object, e As EventArgs) Handles BoutonAnnuler.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Closing with the window's close box disposes the form, just as Annuler and a successful

@@ -7,7 +7,7 @@ Public Class FenetreSupprimerMondatBudgetaire
         Call Supprimer_Mondat_Budgetaire(EtiquetteIdentification.Text)
         Call Supprimer_Details_Mondat_Budgetaire(EtiquetteIdentification.Text)
         Call Supprimer_Operatrions_sur_Comptes_a_Credites_Mondat(EtiquetteIdentification.Text)
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 

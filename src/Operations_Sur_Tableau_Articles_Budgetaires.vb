@@ -286,7 +286,7 @@ Module Operations_Sur_Tableau_Articles_Budgetaires
 
     End Sub
     'proposer un article minister plus court 
-    Sub Proposer_Un_Article_Budgetaire_Plus_Court(ByVal Fenetre, _
+    Sub Proposer_Un_Article_Budgetaire_Plus_Court(ByVal Fenetre As Object, _
                                                    ByVal Texte As String)
         Dim Article As Boolean
         Article = Rechercher_L_Article_Budgetaire_Court(Texte)
@@ -408,7 +408,7 @@ Module Operations_Sur_Tableau_Articles_Budgetaires
 
     ''Versions avec paramatre Fenetre ajouter modifier 
     ''date modif=25 Avril 2015
-    Function Charger_Un_Article_Budgetaire_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Function Charger_Un_Article_Budgetaire_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
         Call Ouvrir_Article_Budgetaire(Identification)
         If RecordsetUnArticleBudgetaire.EOF Then
             FenetreAjouterModifier.EtiquetteIdentification.Text = "00000"
@@ -434,7 +434,7 @@ Module Operations_Sur_Tableau_Articles_Budgetaires
     End Function
     'cette fonction pour un article Budgetaire a deux fenetres ajouter modifier sans caching 
     'etiquette identification
-    Function Charger_Un_Article_Budgetaire_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Function Charger_Un_Article_Budgetaire_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
         Call Ouvrir_Article_Budgetaire(Identification)
         If RecordsetUnArticleBudgetaire.EOF Then
             FenetreAjouterModifier.EtiquetteID_Article.Text = "00000"
@@ -462,7 +462,7 @@ Module Operations_Sur_Tableau_Articles_Budgetaires
     ''' <summary>
     ''' When no article matches, each field shows "." and the function returns False.
     ''' </summary>
-    Function Selection_Un_Article_Budgetaire(ByVal Identification As String, ByVal FenetreSelectionner) _
+    Function Selection_Un_Article_Budgetaire(ByVal Identification As String, ByVal FenetreSelectionner As Object) _
                                                As Boolean
         Call Ouvrir_Article_Budgetaire(Identification)
         If RecordsetUnArticleBudgetaire.EOF Then
@@ -489,7 +489,7 @@ Module Operations_Sur_Tableau_Articles_Budgetaires
 
     'cette fonmcvtion pour les fenetres selectionner mixtes puisque  lrecordset =identifiant 
     'l'idnetifiant est un zone texte dans la fenetre sectionner 
-    Function Selection_Un_Article_Budgetaire_Mixte(ByVal Identification As String, ByVal FenetreSelectionner) _
+    Function Selection_Un_Article_Budgetaire_Mixte(ByVal Identification As String, ByVal FenetreSelectionner As Object) _
                                                As Boolean
         Call Ouvrir_Article_Budgetaire(Identification)
         If RecordsetUnArticleBudgetaire.EOF Then

@@ -221,7 +221,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
     ''' and matched "6011" give SelectionStart 2 and SelectionLength 2. With no match only the
     ''' identification label changes, to "00000".
     ''' </summary>
-    Public Sub Proposer_Un_Compte_a_credite_Plus_Court(ByVal Fenetre, ByVal Texte As String)
+    Public Sub Proposer_Un_Compte_a_credite_Plus_Court(ByVal Fenetre As Object, ByVal Texte As String)
         Dim Existe As Boolean
         Existe = Rechercher_Le_Compte_a_credite_Court(Texte)
         If Existe = False Then
@@ -322,7 +322,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
     ''' On a miss the form is reset to the blank "00000" state and False is returned. The recordset
     ''' is closed on both paths before returning.
     ''' </summary>
-    Public Function Charger_Un_Compte_a_credite_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Public Function Charger_Un_Compte_a_credite_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
         Dim Fini As Boolean
         Call Ouvrir_Compte_a_credite(Identification)
         Fini = RecordsetUnCompteacredite.EOF
@@ -348,7 +348,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
     ''' This matches the routine above except that it writes to EtiquetteID_Codification, for forms
     ''' that name the identification label that way.
     ''' </summary>
-    Public Function Charger_Un_Compte_a_credite_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Public Function Charger_Un_Compte_a_credite_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
         Dim Fini As Boolean
         Call Ouvrir_Compte_a_credite(Identification)
         Fini = RecordsetUnCompteacredite.EOF
@@ -370,7 +370,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
         End Select
     End Function
 
-    Public Function Selection_Un_Compte_a_credite(ByVal Identification As String, ByVal FenetreSelectionner) As Boolean
+    Public Function Selection_Un_Compte_a_credite(ByVal Identification As String, ByVal FenetreSelectionner As Object) As Boolean
         Dim Fini As Boolean
         Call Ouvrir_Compte_a_credite(Identification)
         Fini = RecordsetUnCompteacredite.EOF
@@ -396,7 +396,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
     ''' This matches Selection_Un_Compte_a_credite but writes the identification to
     ''' EtiquetteID_Codification.
     ''' </summary>
-    Public Function Selection_Un_Compte_a_credite_Mixte(ByVal Identification As String, ByVal FenetreSelectionner) As Boolean
+    Public Function Selection_Un_Compte_a_credite_Mixte(ByVal Identification As String, ByVal FenetreSelectionner As Object) As Boolean
         Dim Fini As Boolean
         Call Ouvrir_Compte_a_credite(Identification)
         Fini = RecordsetUnCompteacredite.EOF

@@ -345,7 +345,7 @@ Module Operations_Sur_Tableau_Details_Budgets
 
     'Proposer_Un_Detail_Budget_Plus_Court()
     '-------------------------------------------------------------------
-    Public Sub Proposer_Un_Detail_Budget_Plus_Court(ByVal Fenetre, ByVal Texte As String)
+    Public Sub Proposer_Un_Detail_Budget_Plus_Court(ByVal Fenetre As Object, ByVal Texte As String)
 
         If Rechercher_Le_Detail_Budget_Court(Texte) = False Then
 
@@ -525,7 +525,7 @@ Module Operations_Sur_Tableau_Details_Budgets
     'Renvoi false Si le Detail_Budget à charger n'a pas été trouvé
     'Renvoi true si: Le Detail_Budget à charger a été trouvé et le rechargement à abouti.
     '-------------------------------------------------------------------
-    Public Function Charger_Un_Detail_Budget_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Public Function Charger_Un_Detail_Budget_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
 
         Ouvrir_Detail_Budget(Identification)
 
@@ -568,7 +568,7 @@ Module Operations_Sur_Tableau_Details_Budgets
     'Renvoi false Si le Detail_Budget à charger n'a pas été trouvé
     'Renvoi true si: Le Detail_Budget à charger a été trouvé et le rechargement à abouti.
     '-------------------------------------------------------------------
-    Public Function Charger_Un_Detail_Budget_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Public Function Charger_Un_Detail_Budget_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
 
         Ouvrir_Detail_Budget(Identification)
 
@@ -614,7 +614,7 @@ Module Operations_Sur_Tableau_Details_Budgets
     'Renvoi true si le Detail_Budget à selectionner a été trouvé et retourné en resultat.
     '-------------------------------------------------------------------
 
-    Public Function Selection_Un_Detail_Budget(ByVal Identification As String, ByVal FenetreSelectionner) As Boolean
+    Public Function Selection_Un_Detail_Budget(ByVal Identification As String, ByVal FenetreSelectionner As Object) As Boolean
 
         Ouvrir_Detail_Budget(Identification)
 
@@ -662,7 +662,7 @@ Module Operations_Sur_Tableau_Details_Budgets
     'Renvoi true si le Detail_Budget à selectionner a été trouvé et retourné en resultat.
     '-------------------------------------------------------------------
 
-    Public Function Selection_Un_Detail_Budget_Mixte(ByVal Identification As String, ByVal FenetreSelectionner) As Boolean
+    Public Function Selection_Un_Detail_Budget_Mixte(ByVal Identification As String, ByVal FenetreSelectionner As Object) As Boolean
 
         Ouvrir_Detail_Budget(Identification)
 

@@ -306,7 +306,7 @@ Module Operations_Sur_Tableau_Journees
         FenetreSelectionner.EtiquetteChequeBancaire.Text = ""
 
     End Sub
-    Public Sub Proposer_Une_Journee_Plus_Court(ByVal Fenetre, ByVal Texte As String)
+    Public Sub Proposer_Une_Journee_Plus_Court(ByVal Fenetre As Object, ByVal Texte As String)
         If Rechercher_La_Journee_Court(Texte) = False Then
 
 
@@ -447,7 +447,7 @@ Module Operations_Sur_Tableau_Journees
         RecordsetUneJournee.Close()
     End Function
 
-    Public Function Charger_Une_Journee_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Public Function Charger_Une_Journee_A_Modifier(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
 
 
         Ouvrir_Journee(Identification)
@@ -493,7 +493,7 @@ Module Operations_Sur_Tableau_Journees
     ''' Same as Charger_Une_Journee_A_Modifier, except the identifier goes to
     ''' EtiquetteID_DateJournee.
     ''' </summary>
-    Public Function Charger_Une_Journee_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier) As Boolean
+    Public Function Charger_Une_Journee_A_Modifier_Mixte(ByVal Identification As String, ByVal FenetreAjouterModifier As Object) As Boolean
 
         Ouvrir_Journee(Identification)
 
@@ -526,7 +526,7 @@ Module Operations_Sur_Tableau_Journees
 
 
     End Function
-    Public Function Selection_Une_Journee(ByVal Identification As String, ByVal FenetreSelectionner) As Boolean
+    Public Function Selection_Une_Journee(ByVal Identification As String, ByVal FenetreSelectionner As Object) As Boolean
         Ouvrir_Journee(Identification)
 
         If RecordsetUneJournee.EOF = True Then
@@ -560,7 +560,7 @@ Module Operations_Sur_Tableau_Journees
     ''' Same as Selection_Une_Journee, except the identifier goes to EtiquetteID_DateJournee in both
     ''' branches.
     ''' </summary>
-    Public Function Selection_Une_Journee_Mixte(ByVal Identification As String, ByVal FenetreSelectionner) As Boolean
+    Public Function Selection_Une_Journee_Mixte(ByVal Identification As String, ByVal FenetreSelectionner As Object) As Boolean
         Ouvrir_Journee(Identification)
 
 
