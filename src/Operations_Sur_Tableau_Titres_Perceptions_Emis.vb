@@ -136,7 +136,11 @@ Module Operations_Sur_Tableau_Titres_Perceptions_Emis
                 End If
                 RecordsetTitresPerceptionsEmisFiltrer.MoveNext()
             End While
+            ' Drops the rows of an earlier listing also when every title here is settled.
+            MicrosoftFlexGrid.Rows = i + 1
         End If
+        ' The number of titles shown, for the tab caption.
+        TitresPerceptionsEmisEtablissementChargre.Instanses = MicrosoftFlexGrid.Rows - 1
         ' Closed here so the shared filter recordset is free for the next caller.
         RecordsetTitresPerceptionsEmisFiltrer.Close()
     End Sub

@@ -78,6 +78,19 @@ Friend Module Ecran
                  End Sub)
     End Sub
 
+    ' My.Forms keeps its default instances per thread: the program's windows live on the UI thread,
+    ' so tests read them through this.
+    Public Function Lire(Of T)(Fonction As Func(Of T)) As T
+        Dim Resultat As T
+        Executer(Sub() Resultat = Fonction())
+        Return Resultat
+    End Function
+
+    ' A mouse click on a data row of a grid (the stand-in draws rows 20 pixels high).
+    Public Sub Cliquer(Grille As AxMSFlexGridLib.AxMSFlexGrid, Ligne As Integer)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grille, {New MouseEventArgs(MouseButtons.Left, 1, 2, Ligne * 20 + 10, 0)})
+    End Sub
+
     ' An answer for the next modal window, which must be of type T.
     Public Function Repondre(Of T As Form)(Reponse As Action(Of T)) As Action(Of Form)
         Return Sub(F)

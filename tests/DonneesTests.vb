@@ -1,0 +1,56 @@
+' The program's data layer as its modules use it: ADODB recordsets on the shipped schema.
+Public Class DonneesTests
+    Public Sub New()
+        NouvelleBase()
+    End Sub
+
+    Private Function UnBudget(Depense As Double) As Operations_Sur_Tableau_Budgets.Budget
+        Dim B As New Operations_Sur_Tableau_Budgets.Budget
+        B.ID_Etablissement = "00001"
+        B.AnneeGestion = 2019
+        B.MontantGlobalDepense = Depense
+        B.MontantGlobalRecette = 800
+        Return B
+    End Function
+
+    <Fact>
+    Public Sub Une_ligne_ajoutee_se_relit_et_une_ligne_modifiee_garde_ses_valeurs()
+        Ajouter_Un_Budget(UnBudget(1000))
+        Ajouter_Un_Budget(UnBudget(500))
+        Assert.True(Charger_Un_Budget("00002"))
+        Assert.Equal(500.0, BudgetCharger.MontantGlobalDepense)
+        Assert.Equal(2019, BudgetCharger.AnneeGestion)
+
+        Dim B = UnBudget(700)
+        B.Identification = "00002"
+        Assert.True(Modifier_Un_Budget(B))
+        Assert.True(Charger_Un_Budget("00002"))
+        Assert.Equal(700.0, BudgetCharger.MontantGlobalDepense)
+        Assert.True(Charger_Un_Budget("00001"))
+        Assert.Equal(1000.0, BudgetCharger.MontantGlobalDepense)
+        Assert.False(Modifier_Un_Budget(UnBudget(1)))
+    End Sub
+
+    <Fact>
+    Public Sub Une_somme_sans_ligne_vaut_zero_et_les_annees_filtrent_les_dates()
+        Assert.Equal(0.0, Budget_Etablissement("00001", 2019).Depense)
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', '2018-05-02', 300), ('00002', '00001', '00001', '2019-03-04', 400), ('00003', '00001', '00002', '2019-12-31', 50)")
+        Assert.Equal(450.0, Recouvrement_Etablissement("00001", 2019))
+        Assert.Equal(300.0, Ancien_Recouvrement_Etablissement("00001", 2019))
+        Recouvrements_Gestion_Etablissement("00001", New Date(2019, 6, 30))
+        Assert.Equal(400.0, RecouvrementGestion.Gestion)
+        Dim Grille As New AxMSFlexGridLib.AxMSFlexGrid
+        Dim Cahier As New TabControl
+        For i As Integer = 0 To 4
+            Cahier.TabPages.Add("")
+        Next
+        Afficher_Recouvrements("00001", Grille, Cahier, 2019)
+        Assert.Equal(3, Grille.Rows)
+    End Sub
+
+    <Fact>
+    Public Sub Un_champ_absent_du_resultat_leve_une_erreur()
+        Ajouter_Un_Budget(UnBudget(1000))
+        Assert.ThrowsAny(Of Exception)(Sub() Afficher_Tableau_Budgets_Filtrer("Select Identification From Budgets", New AxMSFlexGridLib.AxMSFlexGrid))
+    End Sub
+End Class
