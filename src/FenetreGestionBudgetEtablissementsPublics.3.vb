@@ -33,4 +33,22 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Under Mono a window that a modal dialog disables is never deactivated, so it is not
+    ''' activated again when the dialog closes as it is under Windows. Once this window has been
+    ''' activated, each time it is enabled again Activated is raised after the dialog's loop ends,
+    ''' so that the lists are reloaded.
+    ''' </summary>
+    Private DejaActivee As Boolean
+
+    Protected Overrides Sub OnActivated(ByVal e As System.EventArgs)
+        DejaActivee = True
+        MyBase.OnActivated(e)
+    End Sub
+
+    Protected Overrides Sub OnEnabledChanged(ByVal e As System.EventArgs)
+        MyBase.OnEnabledChanged(e)
+        If Enabled And DejaActivee Then BeginInvoke(New Action(Sub() If Enabled Then OnActivated(EventArgs.Empty)))
+    End Sub
 End Class

@@ -18,8 +18,11 @@ Public Class DemarrageTests
                                                               F.BoutonEnregistrer.PerformClick()
                                                           End Sub),
                  Repondre(Of FenetreSelectionnerUnEtablissement)(Sub(F)
-                                                                     F.Close()
+                                                                     ' Left as Appiquer leaves it, behind the trial check.
                                                                      Dim Principale = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                                                                     Principale.EtiquetteID_Etablissement.Text = "00001"
+                                                                     Principale.EtiquetteAnneGestion.Text = "2019"
+                                                                     F.Close()
                                                                      Principale.BeginInvoke(New Action(AddressOf Principale.Close))
                                                                  End Sub))
         Assert.Equal("Connecter", Titre)

@@ -169,8 +169,25 @@ Friend Module Ecran
                 Erreurs.Add("Fenetre inattendue : " & F.Name)
                 F.Close()
             Else
-                Attente.Dequeue()(F)
+                ' Run from a timer of its own, so that this one, which does not tick during its
+                ' own Tick, answers the windows that this answer opens.
+                Dim Reponse = Attente.Dequeue()
+                Dim Une As New Windows.Forms.Timer With {.Interval = 1}
+                AddHandler Une.Tick, Sub()
+                                         Une.Dispose()
+                                         Repondre(F, Reponse)
+                                     End Sub
+                Une.Start()
             End If
+        Catch ex As Exception
+            Erreurs.Add(ex.ToString())
+            If Not F.IsDisposed Then F.Close()
+        End Try
+    End Sub
+
+    Private Sub Repondre(F As Form, Reponse As Action(Of Form))
+        Try
+            Reponse(F)
         Catch ex As Exception
             Erreurs.Add(ex.ToString())
             If Not F.IsDisposed Then F.Close()
