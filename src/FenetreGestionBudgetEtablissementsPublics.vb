@@ -25,6 +25,8 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
         EtiquetteId_Utilisateur.Text = "."
         EtiquetteNomUtilisateur.Text = ""
         EtiquettePrenomUtilisateur.Text = ""
+        FenetreConnexionUtilisateur.EtiquetteFenetre.Text = "Connecter"
+        FenetreConnexionUtilisateur.Etiquetteidentification.Text = "00000"
         FenetreConnexionUtilisateur.ShowDialog()
 
     End Sub
