@@ -293,8 +293,8 @@ Public Class FenetreAjouterModifierUnBudget
 
             Case Else
 
-                Budget.MontantGlobalRecette = (ZoneTexteMontantGlobalRecette.Text) - Val(EtiquetteMontantGlobalDepense.Text)
-                Budget.MontantGlobalDepense = (ZoneTexteMontantGlobalDepense.Text) - Val(EtiquetteMontantGlobalRecette.Text)
+                Budget.MontantGlobalRecette = (ZoneTexteMontantGlobalRecette.Text) - Val(EtiquetteMontantGlobalRecette.Text)
+                Budget.MontantGlobalDepense = (ZoneTexteMontantGlobalDepense.Text) - Val(EtiquetteMontantGlobalDepense.Text)
                 Budget.AnneeGestion = ZoneTexteAnneeGestion.Text
                 Budget.ID_Etablissement = EtiquetteID_Etablissement.Text
                 Budget.Identification = EtiquetteIdentification.Text
