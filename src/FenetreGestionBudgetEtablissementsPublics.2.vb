@@ -163,12 +163,15 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
         If Charger_Un_Titre_Perception_Emis_A_Modifier(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0), FenetreAjouterModifierUnTitrePerceptionEmis) Then
             Selection_Un_Minister_Mixte(EtiquetteId_Minister.Text, FenetreAjouterModifierUnTitrePerceptionEmis)
             Selection_Un_Etablissement_Mixte(EtiquetteID_Etablissement.Text, FenetreAjouterModifierUnTitrePerceptionEmis)
+            ' The title is loaded so that TitrePerceptionEmisCharger holds the selected title, whose
+            ' chapter is selected and loaded below.
+            Charger_Un_Titre_Perception_Emis(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0))
             Selection_Un_Chapitre_Recette_Mixte(TitrePerceptionEmisCharger.ID_ChapitreRecette, FenetreAjouterModifierUnTitrePerceptionEmis)
-            ' The chapter loaded for the text boxes comes from column 2 of the titles grid, while
-            ' the selection above uses the loaded title's chapter ID.
-            Charger_Un_Chapitre_Recette(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 2))
-            FenetreAjouterModifierUnTitrePerceptionEmis.ListeZoneTexteChapitresRecettes.Text = ChapitreRecetteCharger.ChapitreRecette
+            Charger_Un_Chapitre_Recette(TitrePerceptionEmisCharger.ID_ChapitreRecette)
+            ' The identifier goes in while its list is still empty: the chapter text then refills
+            ' both lists, and under Mono a refill clears the text of a list whose item was selected.
             FenetreAjouterModifierUnTitrePerceptionEmis.ListeZoneTexteID_ChapitresRecettes.Text = ChapitreRecetteCharger.Identification
+            FenetreAjouterModifierUnTitrePerceptionEmis.ListeZoneTexteChapitresRecettes.Text = ChapitreRecetteCharger.ChapitreRecette
             FenetreAjouterModifierUnTitrePerceptionEmis.ShowDialog()
         End If
     End Sub

@@ -1,0 +1,114 @@
+' The revenue side of the main window: revenue titles, their collections and cancellation titles,
+' and the revenue chapters the titles belong to.
+Public Class RecettesTests
+    Implements IDisposable
+
+    Public Sub New()
+        NouvelleBase()
+        Sql("INSERT INTO Ministers VALUES ('00001', 'Sante', 'MS')")
+        Sql("INSERT INTO Etablissements VALUES ('00001', '00001', 'E01', 'Hopital', 'Rue 1', '4711')")
+        Sql("INSERT INTO Chapitres_Recettes VALUES ('00001', '00001', '70', 'VENTES', '00000'), ('00002', '00001', '71', 'LOYERS', '00000')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ToutFermer()
+    End Sub
+
+    Private Shared Function Jour(Decalage As Integer) As String
+        Return Date.Today.AddDays(Decalage).ToString("dd/MM/yyyy")
+    End Function
+
+    Private Shared Sub Attendre(Condition As Func(Of Boolean))
+        Dim Fin = Date.Now.AddSeconds(5)
+        While Not Condition() AndAlso Date.Now < Fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    ' Under Mono a window disabled by a modal dialog keeps its active state, so closing the dialog
+    ' does not raise the main window's Activated again: its grids reload when the user comes back
+    ' to it from another window, as here.
+    Private Shared Sub Revenir()
+        Executer(Sub()
+                     Dim Principale = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     Dim Active As Boolean
+                     Dim Marquer As EventHandler = Sub() Active = True
+                     AddHandler Principale.Activated, Marquer
+                     Dim Autre As New Form
+                     Autre.Show()
+                     Attendre(Function() Form.ActiveForm Is Autre)
+                     Autre.Close()
+                     Attendre(Function() Active)
+                     RemoveHandler Principale.Activated, Marquer
+                     Assert.True(Active)
+                 End Sub)
+    End Sub
+
+    ' The harness answers each dialog from a timer that does not tick again while its own tick runs,
+    ' so an answer posts its work: a message box or dialog that it opens is then answered too.
+    Private Shared Function Poster(Of T As Form)(Reponse As Action(Of T)) As Action(Of Form)
+        Return Repondre(Of T)(Sub(F) F.BeginInvoke(New Action(Sub()
+                                                                   Reponse(F)
+                                                                   ' A refused entry leaves the dialog open: the user cancels it.
+                                                                   If Not F.IsDisposed Then F.Close()
+                                                               End Sub)))
+    End Function
+
+    Private Shared Sub Remplir(F As FenetreAjouterModifierUnTitrePerceptionEmis, Chapitre As Integer, Titre As String, Numero As String, DateTitre As String, Montant As String)
+        F.ListeZoneTexteChapitresRecettes.SelectedIndex = Chapitre
+        F.ZoneTexteTitrePerceptionEmis.Text = Titre
+        F.ZoneTexteNumero.Text = Numero
+        F.ZoneTexteDateTitre.Text = DateTitre
+        F.ZoneTexteMontant.Text = Montant
+    End Sub
+
+    <Fact>
+    Public Sub Ajouter_un_titre_le_montre_avec_son_reste()
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                              Remplir(T, 1, "LOYER MARS", "12", Jour(0), "1500")
+                                                                              T.BoutonEnregistrer.PerformClick()
+                                                                          End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis"))
+        Revenir()
+        Executer(Sub()
+                     Dim G = Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis
+                     Assert.Equal(2, G.Rows)
+                     Assert.Equal("71.LOYERS", G.TextMatrix(1, 2))
+                     Assert.Equal("LOYER MARS", G.TextMatrix(1, 5))
+                     Assert.Equal(Chaine_Montant(0), G.TextMatrix(1, 7))
+                     Assert.Equal(Chaine_Montant(1500), G.TextMatrix(1, 8))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_un_titre_garde_son_chapitre()
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000), ('00002', '00001', '00001', 2, @p0, 'VENTE', 500)", Date.Today.ToString("yyyy-MM-dd"))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Chapitre As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     F.BoutonModifierTitrePercetionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                              Chapitre = T.ListeZoneTexteChapitresRecettes.Text
+                                                                              T.ZoneTexteMontant.Text = "1200"
+                                                                              T.BoutonEnregistrer.PerformClick()
+                                                                          End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("LOYERS", Chapitre)
+        Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis WHERE Identification = '00001'"))
+        Assert.Equal(1200.0, Sql("SELECT Montant FROM Titres_Perceptions_Emis WHERE Identification = '00001'"))
+        Revenir()
+        Assert.Equal(Chaine_Montant(1200), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
+    End Sub
+End Class
