@@ -94,7 +94,7 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
 
     End Sub
 
-    Private Sub BoutonModifierRecouvrementTitreAnnulation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonModifierRecouvrementTitreAnnulation.Click
+    Private Sub BoutonAjouterRecouvrement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAjouterRecouvrement.Click
 
         FenetreAjouterModifierUnRecouvrement.EtiquetteFenetre.Text = "Ajouter un recouvrement"
 
@@ -122,9 +122,10 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
         If Selection_Un_Titre_Perception_Emis_Mixte(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0), FenetreAjouterModifierUnTitreAnnulation) = True Then
             FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantRecouvrer.Text = Recouvrement_Un_Titre_de_Perception_Emis(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0))
             ' The labels' text is converted to numbers implicitly before subtracting, so both must
-            ' hold numeric text by this point. For example, Montant 1500 and recovered 400 give a
-            ' remainder of 1100.
-            FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantReste.Text = FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontant.Text - FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantRecouvrer.Text
+            ' hold numeric text by this point. Earlier cancellations are taken off too, as in the
+            ' titles grid. For example, Montant 1500, recovered 400 and reduced 300 give a remainder
+            ' of 800.
+            FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantReste.Text = FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontant.Text - FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantRecouvrer.Text - Reduction_Titre_Perception_Emis(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0))
             FenetreAjouterModifierUnTitreAnnulation.ShowDialog()
         Else
         End If

@@ -111,4 +111,92 @@ Public Class RecettesTests
         Revenir()
         Assert.Equal(Chaine_Montant(1200), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
     End Sub
+
+    <Fact>
+    Public Sub Ajouter_un_recouvrement_diminue_le_reste_du_titre()
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Date.Today.ToString("yyyy-MM-dd"))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
+                     F.BoutonAjouterRecouvrement.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                     R.ZoneTexteDateRecouvrement.Text = Jour(0)
+                                                                     R.ZoneTexteMontant.Text = "400"
+                                                                     R.BoutonEnregistrer.PerformClick()
+                                                                 End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal(400.0, Sql("SELECT Montant FROM Recouvrements WHERE ID_TitrePerceptionEmis = '00001' AND ID_Etablissement = '00001'"))
+        Revenir()
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     Assert.Equal(Chaine_Montant(400), F.GridTitresPerceptionsEmis.TextMatrix(1, 7))
+                     Assert.Equal(Chaine_Montant(600), F.GridTitresPerceptionsEmis.TextMatrix(1, 8))
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     Assert.Equal(Chaine_Montant(400), F.GridRecouvrementsTitrePerceptionEmis.TextMatrix(1, 5))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_un_recouvrement_du_titre_selectionne()
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Date.Today.ToString("yyyy-MM-dd"))
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Date.Today.ToString("yyyy-MM-dd"))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     Cliquer(F.GridRecouvrementsTitrePerceptionEmis, 1)
+                     F.BoutonModifierRecouvrementTitreAnnulation.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                     Assert.Equal("400", R.ZoneTexteMontant.Text)
+                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                     R.ZoneTexteMontant.Text = "700"
+                                                                     R.BoutonEnregistrer.PerformClick()
+                                                                 End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Recouvrements"))
+        Assert.Equal(700.0, Sql("SELECT Montant FROM Recouvrements WHERE Identification = '00001'"))
+        Revenir()
+        Assert.Equal(Chaine_Montant(300), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
+    End Sub
+
+    ' A second cancellation that goes past what remains: the excess becomes a negative collection
+    ' and an off-budget revenue.
+    <Fact>
+    Public Sub Annuler_au_dela_du_reste_passe_l_exces_hors_budget()
+        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Aujourdhui)
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Aujourdhui)
+        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 1, @p0, 300)", Aujourdhui)
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Reste As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     F.BoutonTitreAnnulation.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitreAnnulation)(Sub(A)
+                                                                        Reste = A.EtiquetteMontantReste.Text
+                                                                        A.ZoneTexteNumero.Text = "2"
+                                                                        A.ZoneTexteDateTitre.Text = Jour(0)
+                                                                        A.ZoneTexteMontant.Text = "500"
+                                                                        A.BoutonEnregistrer.PerformClick()
+                                                                    End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("300", Reste)
+        Assert.Equal(500.0, Sql("SELECT Montant FROM Titres_Annulations WHERE Identification = '00002' AND ID_TitrePerceptionEmis = '00001'"))
+        Assert.Equal(-200.0, Sql("SELECT Montant FROM Recouvrements WHERE Identification = '00002' AND ID_TitrePerceptionEmis = '00001'"))
+        Assert.Equal(200.0, Sql("SELECT Montant FROM Recettes_Horts_Budgetaires WHERE ID_Etablissement = '00001' AND ID_Rubrique = '00001'"))
+        Revenir()
+        ' The title is settled now, so the titles grid no longer lists it.
+        Assert.Equal(1, Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.Rows))
+    End Sub
 End Class
