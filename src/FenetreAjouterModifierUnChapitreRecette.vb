@@ -525,7 +525,7 @@ Public Class FenetreAjouterModifierUnChapitreRecette
 
         ' This runs on every selection change of the article list, including changes made by code
         ' such as the filling done at Load.
-        Synchroniser_Listes_Zone_de_Texte_Articles_Budgetaires(ListeZoneTexteID_ArticlesBudgetaires, ListeZoneTexteArticlesBudgetaires, EtiquetteEtiquetteID_Article, EtiquetteEtiquetteArticle)
+        Synchroniser_Listes_Zone_de_Texte_Articles_Budgetaires(ListeZoneTexteID_ArticlesBudgetaires, ListeZoneTexteArticlesBudgetaires, EtiquetteID_Article, EtiquetteArticle)
 
     End Sub
 
@@ -536,11 +536,11 @@ Public Class FenetreAjouterModifierUnChapitreRecette
     Private Sub FenetreAjouterModifierUnChapitreRecette_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim Requette As String
         ' The minister value has its single quotes doubled so it stays inside the SQL literal.
-        ' Like is given no wildcard here. The Type value is matched as written, trailing space
-        ' included.
-        Requette = "Select * From Articles_Budgetaires where ID_Minister Like '" & Replace(EtiquetteEtiquetteID_Minister.Text, "'", "''") & "' And Type = '" & "Article speciale depeonse recette " & "'"
+        ' Like is given no wildcard here. The Type is the one the article window offers for
+        ' special articles.
+        Requette = "Select * From Articles_Budgetaires where ID_Minister Like '" & Replace(EtiquetteID_Minister.Text, "'", "''") & "' And Type = '" & "Speciale" & "'"
         ' The filter fills the identifier list and the article list from the same query.
-        Filtere_TABLEAU_Chapitres_Recettes_Sur_Liste_Zone_Texte(ListeZoneTexteID_ArticlesBudgetaires, ListeZoneTexteArticlesBudgetaires, Requette)
+        Filtere_TABLEAU_Articles_Budgetaires_Sur_Liste_Zone_Texte(ListeZoneTexteID_ArticlesBudgetaires, ListeZoneTexteArticlesBudgetaires, Requette)
 
         ' One entry is appended after the query results, so it always sits last in the list.
         ListeZoneTexteArticlesBudgetaires.Items.Add("Recette etablissement")

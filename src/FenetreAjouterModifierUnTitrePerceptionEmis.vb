@@ -913,6 +913,37 @@ Public Class FenetreAjouterModifierUnTitrePerceptionEmis
     End Sub
 
 
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+
+        ' The chapter selected in this window is loaded into the chapter window for modification.
+        FenetreAjouterModifierUnChapitreRecette.EtiquetteFenetre.Text = "Modifier le chapitre recette"
+
+        If Charger_Un_Chapitre_Recette_A_Modifier(EtiquetteID_ChapitreRecette.Text, FenetreAjouterModifierUnChapitreRecette) Then
+
+            Selection_Un_Minister_Mixte(EtiquetteID_Minister.Text, _
+                FenetreAjouterModifierUnChapitreRecette)
+
+            ' The chapter's own article is shown; a chapter without one keeps the establishment
+            ' revenue that Nouveau gives.
+            If Charger_Un_Article_Budgetaire(EtiquetteID_ArticleBudgetaire.Text) Then
+                FenetreAjouterModifierUnChapitreRecette.ListeZoneTexteArticlesBudgetaires.Text = ArticleBudgetaireCharger.Article
+                FenetreAjouterModifierUnChapitreRecette.EtiquetteID_Article.Text = ArticleBudgetaireCharger.Identification
+                FenetreAjouterModifierUnChapitreRecette.EtiquetteCodificationArticleBudgetaire.Text = ArticleBudgetaireCharger.Codification
+                FenetreAjouterModifierUnChapitreRecette.EtiquetteArticle.Text = ArticleBudgetaireCharger.Article
+            Else
+                FenetreAjouterModifierUnChapitreRecette.ListeZoneTexteArticlesBudgetaires.Text = "Recette etablissement"
+                FenetreAjouterModifierUnChapitreRecette.EtiquetteID_Article.Text = "00000"
+                FenetreAjouterModifierUnChapitreRecette.EtiquetteCodificationArticleBudgetaire.Text = "0.0.0"
+                FenetreAjouterModifierUnChapitreRecette.EtiquetteArticle.Text = "Recette etablissement"
+            End If
+
+            FenetreAjouterModifierUnChapitreRecette.ShowDialog()
+
+        End If
+
+    End Sub
+
+
     Private Sub ZoneTexteTitrePerceptionEmis_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoneTexteTitrePerceptionEmis.TextChanged
 
     End Sub

@@ -199,4 +199,97 @@ Public Class RecettesTests
         ' The title is settled now, so the titles grid no longer lists it.
         Assert.Equal(1, Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.Rows))
     End Sub
+
+    <Fact>
+    Public Sub Nouveau_chapitre_recette_avec_l_article_choisi()
+        Sql("INSERT INTO Articles_Budgetaires VALUES ('00001', '00001', '00001', '00001', 'Speciale', '7011', 'VENTE PRODUITS'), ('00002', '00001', '00001', '00001', 'Normal', '6011', 'ACHATS'), ('00003', '00002', '00002', '00002', 'Speciale', '7012', 'AUTRE MINISTERE')")
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Articles As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T) T.Button1.PerformClick()),
+                 Poster(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
+                                                                        For Each Article In C.ListeZoneTexteArticlesBudgetaires.Items
+                                                                            Articles &= Article & ";"
+                                                                        Next
+                                                                        C.ListeZoneTexteArticlesBudgetaires.SelectedIndex = 0
+                                                                        C.ZoneTexteCodification.Text = "72"
+                                                                        C.ZoneTexteChapitreRecette.Text = "SUBVENTIONS"
+                                                                        C.BoutonEnregistrer.PerformClick()
+                                                                    End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("VENTE PRODUITS;Recette etablissement;", Articles)
+        Assert.Equal("00001", Sql("SELECT ID_ArticleBudgetaire FROM Chapitres_Recettes WHERE Identification = '00003' AND ID_Minister = '00001' AND Codification = '72' AND ChapitreRecette = 'SUBVENTIONS'"))
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_le_chapitre_recette_choisi_garde_son_article()
+        Sql("INSERT INTO Articles_Budgetaires VALUES ('00001', '00001', '00001', '00001', 'Speciale', '7011', 'VENTE PRODUITS')")
+        Sql("UPDATE Chapitres_Recettes SET ID_ArticleBudgetaire = '00001' WHERE Identification = '00002'")
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Article As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                            T.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                            T.Button2.PerformClick()
+                                                                        End Sub),
+                 Poster(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
+                                                                        Article = C.ListeZoneTexteArticlesBudgetaires.Text
+                                                                        C.ZoneTexteChapitreRecette.Text = "LOYERS ET CHARGES"
+                                                                        C.BoutonEnregistrer.PerformClick()
+                                                                    End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("VENTE PRODUITS", Article)
+        Assert.Equal(2L, Sql("SELECT COUNT(*) FROM Chapitres_Recettes"))
+        Assert.Equal("00001", Sql("SELECT ID_ArticleBudgetaire FROM Chapitres_Recettes WHERE Identification = '00002' AND Codification = '71' AND ChapitreRecette = 'LOYERS ET CHARGES'"))
+    End Sub
+
+    <Fact>
+    Public Sub Une_date_de_titre_a_plus_de_90_jours_est_refusee()
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                            Remplir(T, 0, "VENTE", "1", Jour(91), "100")
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                            T.ZoneTexteDateTitre.Text = Jour(-91)
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                        End Sub))
+        Assert.Equal({"taper la date du titreDate maximal", "taper la date du titreDate minimal"}, Messages)
+        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM Titres_Perceptions_Emis"))
+    End Sub
+
+    ' What remains of a title takes off its collections and its cancellations.
+    <Fact>
+    Public Sub Un_recouvrement_au_dela_du_reste_est_refuse()
+        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Aujourdhui)
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Aujourdhui)
+        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 1, @p0, 300)", Aujourdhui)
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
+                     F.BoutonAjouterRecouvrement.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                     R.ZoneTexteDateRecouvrement.Text = Jour(0)
+                                                                     R.ZoneTexteMontant.Text = "301"
+                                                                     R.BoutonEnregistrer.PerformClick()
+                                                                 End Sub))
+        Assert.Equal({"Taper le montant recouvrer"}, Messages)
+        Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Recouvrements"))
+    End Sub
 End Class
