@@ -72,9 +72,9 @@ Public Class RecettesTests
                      F.BoutonAjouterTitredePerceptionEmis.PerformClick()
                  End Sub,
                  Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
-                                                                              Remplir(T, 1, "LOYER MARS", "12", Jour(0), "1500")
-                                                                              T.BoutonEnregistrer.PerformClick()
-                                                                          End Sub))
+                                                                            Remplir(T, 1, "LOYER MARS", "12", Jour(0), "1500")
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                        End Sub))
         Assert.Empty(Messages)
         Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis"))
         Revenir()
@@ -100,10 +100,10 @@ Public Class RecettesTests
                      F.BoutonModifierTitrePercetionEmis.PerformClick()
                  End Sub,
                  Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
-                                                                              Chapitre = T.ListeZoneTexteChapitresRecettes.Text
-                                                                              T.ZoneTexteMontant.Text = "1200"
-                                                                              T.BoutonEnregistrer.PerformClick()
-                                                                          End Sub))
+                                                                            Chapitre = T.ListeZoneTexteChapitresRecettes.Text
+                                                                            T.ZoneTexteMontant.Text = "1200"
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                        End Sub))
         Assert.Empty(Messages)
         Assert.Equal("LOYERS", Chapitre)
         Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis WHERE Identification = '00001'"))
