@@ -1,0 +1,295 @@
+' The revenue side of the main window: revenue titles, their collections and cancellation titles,
+' and the revenue chapters the titles belong to.
+Public Class RecettesTests
+    Implements IDisposable
+
+    Public Sub New()
+        NouvelleBase()
+        Sql("INSERT INTO Ministers VALUES ('00001', 'Sante', 'MS')")
+        Sql("INSERT INTO Etablissements VALUES ('00001', '00001', 'E01', 'Hopital', 'Rue 1', '4711')")
+        Sql("INSERT INTO Chapitres_Recettes VALUES ('00001', '00001', '70', 'VENTES', '00000'), ('00002', '00001', '71', 'LOYERS', '00000')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ToutFermer()
+    End Sub
+
+    Private Shared Function Jour(Decalage As Integer) As String
+        Return Date.Today.AddDays(Decalage).ToString("dd/MM/yyyy")
+    End Function
+
+    Private Shared Sub Attendre(Condition As Func(Of Boolean))
+        Dim Fin = Date.Now.AddSeconds(5)
+        While Not Condition() AndAlso Date.Now < Fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    ' Under Mono a window disabled by a modal dialog keeps its active state, so closing the dialog
+    ' does not raise the main window's Activated again: its grids reload when the user comes back
+    ' to it from another window, as here.
+    Private Shared Sub Revenir()
+        Executer(Sub()
+                     Dim Principale = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     Dim Active As Boolean
+                     Dim Marquer As EventHandler = Sub() Active = True
+                     AddHandler Principale.Activated, Marquer
+                     Dim Autre As New Form
+                     Autre.Show()
+                     Attendre(Function() Form.ActiveForm Is Autre)
+                     Autre.Close()
+                     Attendre(Function() Active)
+                     RemoveHandler Principale.Activated, Marquer
+                     Assert.True(Active)
+                 End Sub)
+    End Sub
+
+    ' The harness answers each dialog from a timer that does not tick again while its own tick runs,
+    ' so an answer posts its work: a message box or dialog that it opens is then answered too.
+    Private Shared Function Poster(Of T As Form)(Reponse As Action(Of T)) As Action(Of Form)
+        Return Repondre(Of T)(Sub(F) F.BeginInvoke(New Action(Sub()
+                                                                   Reponse(F)
+                                                                   ' A refused entry leaves the dialog open: the user cancels it.
+                                                                   If Not F.IsDisposed Then F.Close()
+                                                               End Sub)))
+    End Function
+
+    Private Shared Sub Remplir(F As FenetreAjouterModifierUnTitrePerceptionEmis, Chapitre As Integer, Titre As String, Numero As String, DateTitre As String, Montant As String)
+        F.ListeZoneTexteChapitresRecettes.SelectedIndex = Chapitre
+        F.ZoneTexteTitrePerceptionEmis.Text = Titre
+        F.ZoneTexteNumero.Text = Numero
+        F.ZoneTexteDateTitre.Text = DateTitre
+        F.ZoneTexteMontant.Text = Montant
+    End Sub
+
+    <Fact>
+    Public Sub Ajouter_un_titre_le_montre_avec_son_reste()
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                            Remplir(T, 1, "LOYER MARS", "12", Jour(0), "1500")
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                        End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis"))
+        Revenir()
+        Executer(Sub()
+                     Dim G = Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis
+                     Assert.Equal(2, G.Rows)
+                     Assert.Equal("71.LOYERS", G.TextMatrix(1, 2))
+                     Assert.Equal("LOYER MARS", G.TextMatrix(1, 5))
+                     Assert.Equal(Chaine_Montant(0), G.TextMatrix(1, 7))
+                     Assert.Equal(Chaine_Montant(1500), G.TextMatrix(1, 8))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_un_titre_garde_son_chapitre()
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000), ('00002', '00001', '00001', 2, @p0, 'VENTE', 500)", Date.Today.ToString("yyyy-MM-dd"))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Chapitre As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     F.BoutonModifierTitrePercetionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                            Chapitre = T.ListeZoneTexteChapitresRecettes.Text
+                                                                            T.ZoneTexteMontant.Text = "1200"
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                        End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("LOYERS", Chapitre)
+        Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis WHERE Identification = '00001'"))
+        Assert.Equal(1200.0, Sql("SELECT Montant FROM Titres_Perceptions_Emis WHERE Identification = '00001'"))
+        Revenir()
+        Assert.Equal(Chaine_Montant(1200), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
+    End Sub
+
+    <Fact>
+    Public Sub Ajouter_un_recouvrement_diminue_le_reste_du_titre()
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Date.Today.ToString("yyyy-MM-dd"))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
+                     F.BoutonAjouterRecouvrement.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                     R.ZoneTexteDateRecouvrement.Text = Jour(0)
+                                                                     R.ZoneTexteMontant.Text = "400"
+                                                                     R.BoutonEnregistrer.PerformClick()
+                                                                 End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal(400.0, Sql("SELECT Montant FROM Recouvrements WHERE ID_TitrePerceptionEmis = '00001' AND ID_Etablissement = '00001'"))
+        Revenir()
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     Assert.Equal(Chaine_Montant(400), F.GridTitresPerceptionsEmis.TextMatrix(1, 7))
+                     Assert.Equal(Chaine_Montant(600), F.GridTitresPerceptionsEmis.TextMatrix(1, 8))
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     Assert.Equal(Chaine_Montant(400), F.GridRecouvrementsTitrePerceptionEmis.TextMatrix(1, 5))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_un_recouvrement_du_titre_selectionne()
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Date.Today.ToString("yyyy-MM-dd"))
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Date.Today.ToString("yyyy-MM-dd"))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     Cliquer(F.GridRecouvrementsTitrePerceptionEmis, 1)
+                     F.BoutonModifierRecouvrementTitreAnnulation.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                     Assert.Equal("400", R.ZoneTexteMontant.Text)
+                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                     R.ZoneTexteMontant.Text = "700"
+                                                                     R.BoutonEnregistrer.PerformClick()
+                                                                 End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Recouvrements"))
+        Assert.Equal(700.0, Sql("SELECT Montant FROM Recouvrements WHERE Identification = '00001'"))
+        Revenir()
+        Assert.Equal(Chaine_Montant(300), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
+    End Sub
+
+    ' A second cancellation that goes past what remains: the excess becomes a negative collection
+    ' and an off-budget revenue.
+    <Fact>
+    Public Sub Annuler_au_dela_du_reste_passe_l_exces_hors_budget()
+        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Aujourdhui)
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Aujourdhui)
+        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 1, @p0, 300)", Aujourdhui)
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Reste As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     F.BoutonTitreAnnulation.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitreAnnulation)(Sub(A)
+                                                                        Reste = A.EtiquetteMontantReste.Text
+                                                                        A.ZoneTexteNumero.Text = "2"
+                                                                        A.ZoneTexteDateTitre.Text = Jour(0)
+                                                                        A.ZoneTexteMontant.Text = "500"
+                                                                        A.BoutonEnregistrer.PerformClick()
+                                                                    End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("300", Reste)
+        Assert.Equal(500.0, Sql("SELECT Montant FROM Titres_Annulations WHERE Identification = '00002' AND ID_TitrePerceptionEmis = '00001'"))
+        Assert.Equal(-200.0, Sql("SELECT Montant FROM Recouvrements WHERE Identification = '00002' AND ID_TitrePerceptionEmis = '00001'"))
+        Assert.Equal(200.0, Sql("SELECT Montant FROM Recettes_Horts_Budgetaires WHERE ID_Etablissement = '00001' AND ID_Rubrique = '00001'"))
+        Revenir()
+        ' The title is settled now, so the titles grid no longer lists it.
+        Assert.Equal(1, Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.Rows))
+    End Sub
+
+    <Fact>
+    Public Sub Nouveau_chapitre_recette_avec_l_article_choisi()
+        Sql("INSERT INTO Articles_Budgetaires VALUES ('00001', '00001', '00001', '00001', 'Speciale', '7011', 'VENTE PRODUITS'), ('00002', '00001', '00001', '00001', 'Normal', '6011', 'ACHATS'), ('00003', '00002', '00002', '00002', 'Speciale', '7012', 'AUTRE MINISTERE')")
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Articles As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T) T.Button1.PerformClick()),
+                 Poster(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
+                                                                        For Each Article In C.ListeZoneTexteArticlesBudgetaires.Items
+                                                                            Articles &= Article & ";"
+                                                                        Next
+                                                                        C.ListeZoneTexteArticlesBudgetaires.SelectedIndex = 0
+                                                                        C.ZoneTexteCodification.Text = "72"
+                                                                        C.ZoneTexteChapitreRecette.Text = "SUBVENTIONS"
+                                                                        C.BoutonEnregistrer.PerformClick()
+                                                                    End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("VENTE PRODUITS;Recette etablissement;", Articles)
+        Assert.Equal("00001", Sql("SELECT ID_ArticleBudgetaire FROM Chapitres_Recettes WHERE Identification = '00003' AND ID_Minister = '00001' AND Codification = '72' AND ChapitreRecette = 'SUBVENTIONS'"))
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_le_chapitre_recette_choisi_garde_son_article()
+        Sql("INSERT INTO Articles_Budgetaires VALUES ('00001', '00001', '00001', '00001', 'Speciale', '7011', 'VENTE PRODUITS')")
+        Sql("UPDATE Chapitres_Recettes SET ID_ArticleBudgetaire = '00001' WHERE Identification = '00002'")
+        OuvrirPrincipale("00001", "00001", "2019")
+        Dim Article As String = Nothing
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                            T.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                            T.Button2.PerformClick()
+                                                                        End Sub),
+                 Poster(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
+                                                                        Article = C.ListeZoneTexteArticlesBudgetaires.Text
+                                                                        C.ZoneTexteChapitreRecette.Text = "LOYERS ET CHARGES"
+                                                                        C.BoutonEnregistrer.PerformClick()
+                                                                    End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("VENTE PRODUITS", Article)
+        Assert.Equal(2L, Sql("SELECT COUNT(*) FROM Chapitres_Recettes"))
+        Assert.Equal("00001", Sql("SELECT ID_ArticleBudgetaire FROM Chapitres_Recettes WHERE Identification = '00002' AND Codification = '71' AND ChapitreRecette = 'LOYERS ET CHARGES'"))
+    End Sub
+
+    <Fact>
+    Public Sub Une_date_de_titre_a_plus_de_90_jours_est_refusee()
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                            Remplir(T, 0, "VENTE", "1", Jour(91), "100")
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                            T.ZoneTexteDateTitre.Text = Jour(-91)
+                                                                            T.BoutonEnregistrer.PerformClick()
+                                                                        End Sub))
+        Assert.Equal({"taper la date du titreDate maximal", "taper la date du titreDate minimal"}, Messages)
+        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM Titres_Perceptions_Emis"))
+    End Sub
+
+    ' What remains of a title takes off its collections and its cancellations.
+    <Fact>
+    Public Sub Un_recouvrement_au_dela_du_reste_est_refuse()
+        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Aujourdhui)
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Aujourdhui)
+        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 1, @p0, 300)", Aujourdhui)
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
+                     F.BoutonAjouterRecouvrement.PerformClick()
+                 End Sub,
+                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                     R.ZoneTexteDateRecouvrement.Text = Jour(0)
+                                                                     R.ZoneTexteMontant.Text = "301"
+                                                                     R.BoutonEnregistrer.PerformClick()
+                                                                 End Sub))
+        Assert.Equal({"Taper le montant recouvrer"}, Messages)
+        Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Recouvrements"))
+    End Sub
+End Class
