@@ -135,7 +135,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
         Dim Trouver As Boolean
         Dim S As Boolean = True
         Dim AvancerRangee As Integer
-        If MicrosoftFlexGrid.Cols > 1 Then
+        If MicrosoftFlexGrid.Rows > 1 Then
             Do While Trouver <> True
                 Rangee = Rangee + 1
                 Select Case Charger_Un_Compte_a_credite(MicrosoftFlexGrid.TextMatrix(Rangee, IndexColone))
@@ -377,7 +377,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
         Select Case Fini
             Case True
                 ' "." marks a missing account so the labels are never left blank.
-                FenetreSelectionner.EtiquetteID_Codification.Text = "."
+                FenetreSelectionner.EtiquetteIdentification.Text = "."
                 FenetreSelectionner.EtiquetteCodification.Text = "."
                 FenetreSelectionner.EtiquetteCompte.Text = "."
                 FenetreSelectionner.EtiquetteType.Text = "."
