@@ -103,7 +103,7 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
         'ajouter compte a credites
         FenetreAjouterModifierUneOperationsurCompteaCredite.EtiquetteFenetre.Text = "Ajouter compte a credites modats"
         FenetreAjouterModifierUneOperationsurCompteaCredite.EtiquetteID_Etablissement.Text = EtiquetteID_Etablissement.Text
-        FenetreAjouterModifierUneOperationsurCompteaCredite.EtiquetteEtiquetteIdentification.Text = "....."
+        FenetreAjouterModifierUneOperationsurCompteaCredite.EtiquetteIdentification.Text = "....."
         If Charger_Un_Mondat_Budgetaire(GridMondats.TextMatrix(GridMondats.Row, 0)) Then
 
             FenetreAjouterModifierUneOperationsurCompteaCredite.EtiquetteID_Mondat.Text = MondatBudgetaireCharger.Identification
