@@ -11,4 +11,8 @@ Public Class FenetreSupprimerMondatBudgetaire
 
     End Sub
 
+    Private Sub BoutonAnnuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonAnnuler.Click
+        Me.Close()
+    End Sub
+
 End Class
