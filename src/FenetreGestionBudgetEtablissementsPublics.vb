@@ -79,7 +79,7 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
 
     End Sub
 
-    Private Sub BoutonNouveauDepenseHortBudget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BoutonNouveauDepenseHortBudget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonNouveauDepenseHortBudget.Click
 
         FenetreAjouterModifierUneDepenseHortBudgetaire.EtiquetteFenetre.Text = "Nouveau depense hort budget"
         FenetreAjouterModifierUneDepenseHortBudgetaire.EtiquetteID_Etablissement.Text = EtiquetteID_Etablissement.Text
@@ -88,6 +88,22 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
         If Charger_Une_Depense_Hort_Budgetaire_A_Modifier("xxxxx", FenetreAjouterModifierUneDepenseHortBudgetaire) = False Then
             Selection_Une_Rubrique_Mixte("xxxxx", FenetreAjouterModifierUneDepenseHortBudgetaire)
             Selection_Une_Recette_Hort_Budgetaire_Mixte("xxxx", FenetreAjouterModifierUneDepenseHortBudgetaire)
+            FenetreAjouterModifierUneDepenseHortBudgetaire.ShowDialog()
+        Else
+        End If
+
+    End Sub
+
+    Private Sub BoutonModifierDepenseHortBudget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonModifierDepenseHortBudget.Click
+
+        FenetreAjouterModifierUneDepenseHortBudgetaire.EtiquetteFenetre.Text = "Modifier la depense hort budget"
+
+        ' The record key is column 0 of the current grid row; the loader also fills the
+        ' establishment and year of that expense. Its rubric and revenue are then selected from the
+        ' IDs the loader put into the dialog.
+        If Charger_Une_Depense_Hort_Budgetaire_A_Modifier(GridDepensesHortsBudgetaires.TextMatrix(GridDepensesHortsBudgetaires.Row, 0), FenetreAjouterModifierUneDepenseHortBudgetaire) = True Then
+            Selection_Une_Rubrique_Mixte(FenetreAjouterModifierUneDepenseHortBudgetaire.EtiquetteID_Rubrique.Text, FenetreAjouterModifierUneDepenseHortBudgetaire)
+            Selection_Une_Recette_Hort_Budgetaire_Mixte(FenetreAjouterModifierUneDepenseHortBudgetaire.EtiquetteID_Recette.Text, FenetreAjouterModifierUneDepenseHortBudgetaire)
             FenetreAjouterModifierUneDepenseHortBudgetaire.ShowDialog()
         Else
         End If
