@@ -122,6 +122,9 @@ Module Operations_Sur_Tableau_Recettes_Horts_Budgetaires
 
             Loop
 
+            ' Drops the rows of the previous listing when fewer entries are shown, none included.
+            MicrosoftFlexGrid.Rows = i + 1
+
         End If
 
         RecordsetRecettesHortsBudgetairesFiltrer.Close()
