@@ -630,6 +630,12 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
         ' fills. It must be set by the caller before a heading is chosen.
         sql = "Select * From Recettes_Horts_Budgetaires Where ID_Etablissement Like '" & Replace(EtiquetteID_Etablissement.Text, "'", "''") & "' And ID_Rubrique LIKE '" & Replace(EtiquetteID_Rubrique.Text, "'", "''") & "'"
         Call Filtere_TABLEAU_Recettes_Horts_Budgetaires_Sur_Liste_Zone_Texte(ListeZoneTexteID_Recettes, ListeZoneTexteRecettes, sql)
+        ' In modify mode the expense's own revenue, already spent by this expense, stays in the list
+        ' so that it can be picked again and the list checks at save time pass.
+        If InStr(EtiquetteFenetre.Text, "Modifier") > 0 AndAlso Charger_Une_Depense_Hort_Budgetaire(EtiquetteIdentification.Text) AndAlso DepenseHortBudgetaireCharger.ID_Rubrique = EtiquetteID_Rubrique.Text AndAlso Charger_Une_Recette_Hort_Budgetaire(DepenseHortBudgetaireCharger.ID_Recette) Then
+            ListeZoneTexteID_Recettes.Items.Add(RecetteHortBudgetaireCharger.Identification)
+            ListeZoneTexteRecettes.Items.Add(RecetteHortBudgetaireCharger.Recette)
+        End If
         ' This runs after the revenue lists are refilled for the new heading, with a fixed id
         ' rather than one taken from the lists.
         Call Selection_Une_Recette_Hort_Budgetaire_Mixte("xxxxxxxxx", Me)
