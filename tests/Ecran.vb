@@ -160,6 +160,9 @@ Friend Module Ecran
         End If
         Dim F = Modales.FirstOrDefault(Function(x) Not Traitees.Contains(x))
         If F Is Nothing Then Return
+        ' Mono ignores a close while another modal window is still the active one: wait for it.
+        Dim Active = Form.ActiveForm
+        If Active IsNot Nothing AndAlso Active IsNot F AndAlso Active.Modal Then Return
         Traitees.Add(F)
         Try
             If F.GetType().Name = "MessageBoxForm" Then
