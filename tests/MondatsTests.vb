@@ -19,32 +19,6 @@ Public Class MondatsTests
         ToutFermer()
     End Sub
 
-    ' The harness's timer does not tick while one of its answers runs: an answer that opens a
-    ' MsgBox or a dialog runs once the tick is over.
-    Private Shared Function Poster(Of T As Form)(Reponse As Action(Of T)) As Action(Of Form)
-        Return Repondre(Of T)(Sub(F) F.BeginInvoke(New Action(Sub() Reponse(F))))
-    End Function
-
-    Private Shared Sub Attendre(Condition As Func(Of Boolean))
-        Dim Fin = Date.Now.AddSeconds(5)
-        While Not Condition() AndAlso Date.Now < Fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
-    ' Under Mono, closing a dialog raises no Activated on the main window: the user comes back to
-    ' it from another window, and its Activated handler reloads the lists and totals.
-    Private Shared Sub Revenir()
-        Executer(Sub()
-                     Dim Autre As New Form
-                     Autre.Show()
-                     Attendre(Function() Form.ActiveForm Is Autre)
-                     Autre.Close()
-                     Attendre(Function() Form.ActiveForm Is Fenetres.FenetreGestionBudgetEtablissementsPublics)
-                 End Sub)
-    End Sub
-
     ' The main window on its Mondats tab, the given order row selected, then the button clicked.
     Private Sub Cliquer_Sur(Bouton As Func(Of FenetreGestionBudgetEtablissementsPublics, Button), Ligne As Integer, ParamArray Reponses() As Action(Of Form))
         Executer(Sub()
@@ -77,19 +51,19 @@ Public Class MondatsTests
     Public Sub Un_mondat_au_dela_du_solde_sans_numero_ou_trop_ancien_est_refuse()
         OuvrirPrincipale("00001", "00001", "2019")
         Cliquer_Sur(Function(F) F.BoutonAjouterMondatBudgetaire, 0,
-                    Poster(Of FenetreAjouterModifierUnMondatBudgetaire)(Sub(F)
-                                                                            F.ZoneTexteNumero.Text = "12"
-                                                                            F.ZoneTexteDateMondat.Text = Aujourdhui
-                                                                            F.ZoneTexteMontantBrut.Text = "3401"
-                                                                            F.BoutonEnregistrer.PerformClick()
-                                                                            F.ZoneTexteMontantBrut.Text = "3400"
-                                                                            F.ZoneTexteNumero.Text = ""
-                                                                            F.BoutonEnregistrer.PerformClick()
-                                                                            F.ZoneTexteNumero.Text = "12"
-                                                                            F.ZoneTexteDateMondat.Text = Date.Today.AddDays(-91).ToString("dd/MM/yyyy")
-                                                                            F.BoutonEnregistrer.PerformClick()
-                                                                            F.BoutonAnnuler.PerformClick()
-                                                                        End Sub))
+                    Repondre(Of FenetreAjouterModifierUnMondatBudgetaire)(Sub(F)
+                                                                              F.ZoneTexteNumero.Text = "12"
+                                                                              F.ZoneTexteDateMondat.Text = Aujourdhui
+                                                                              F.ZoneTexteMontantBrut.Text = "3401"
+                                                                              F.BoutonEnregistrer.PerformClick()
+                                                                              F.ZoneTexteMontantBrut.Text = "3400"
+                                                                              F.ZoneTexteNumero.Text = ""
+                                                                              F.BoutonEnregistrer.PerformClick()
+                                                                              F.ZoneTexteNumero.Text = "12"
+                                                                              F.ZoneTexteDateMondat.Text = Date.Today.AddDays(-91).ToString("dd/MM/yyyy")
+                                                                              F.BoutonEnregistrer.PerformClick()
+                                                                              F.BoutonAnnuler.PerformClick()
+                                                                          End Sub))
         Assert.Equal({"taper le montant brut", "taper numero de mondat", "taper la date du mondatDate minimal"}, Messages)
         Assert.Equal(3L, Sql("SELECT COUNT(*) FROM Mondats_Budgetaires"))
     End Sub
@@ -129,7 +103,6 @@ Public Class MondatsTests
                                                                     F.BoutonEnregistrer.PerformClick()
                                                                 End Sub))
         Assert.Equal("3", Numero)
-        Revenir()
         Executer(Sub()
                      Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
                      Assert.Equal(2, F.GridMondats.Rows)
@@ -150,13 +123,13 @@ Public Class MondatsTests
         OuvrirPrincipale("00001", "00001", "2019")
         Dim Lu As New List(Of String)
         Cliquer_Sur(Function(F) F.Button10, 1,
-                    Poster(Of FenetreAjouterModifierUnDetailMondatBudgetaire)(Sub(F)
-                                                                                  F.ListeZoneTexteArticles.SelectedIndex = 0
-                                                                                  Lu.AddRange({F.EtiquetteMontantReste.Text, F.EtiquetteArticle.Text, F.EtiquetteMontantBudgetArticle.Text, F.EtiquetteDepensesArticle.Text, F.EtiquetteBudgetResteArticle.Text})
-                                                                                  F.ZoneTexteMontant.Text = "400"
-                                                                                  F.BoutonEnregistrer.PerformClick()
-                                                                                  F.BoutonAnnuler.PerformClick()
-                                                                              End Sub))
+                    Repondre(Of FenetreAjouterModifierUnDetailMondatBudgetaire)(Sub(F)
+                                                                                    F.ListeZoneTexteArticles.SelectedIndex = 0
+                                                                                    Lu.AddRange({F.EtiquetteMontantReste.Text, F.EtiquetteArticle.Text, F.EtiquetteMontantBudgetArticle.Text, F.EtiquetteDepensesArticle.Text, F.EtiquetteBudgetResteArticle.Text})
+                                                                                    F.ZoneTexteMontant.Text = "400"
+                                                                                    F.BoutonEnregistrer.PerformClick()
+                                                                                    F.BoutonAnnuler.PerformClick()
+                                                                                End Sub))
         Assert.Equal({Chaine_Montant(1000), "Fournitures", Chaine_Montant(3000), Chaine_Montant(500), Chaine_Montant(2500)}, Lu)
         ' The dialog takes only orders dated in the 90 days around today; the 2019 order is refused.
         Assert.Equal({"taper la date du mondatDate minimal"}, Messages)
@@ -220,23 +193,23 @@ Public Class MondatsTests
         OuvrirPrincipale("00001", "00001", "2019")
         Dim Nom As String = Nothing
         Cliquer_Sur(Function(F) F.Button11, 1,
-                    Poster(Of FenetreAjouterModifierUneOperationsurCompteaCredite)(Sub(F)
-                                                                                       F.BoutonAjouterUnCompte.PerformClick()
-                                                                                       F.ListeZoneTexteComptesaCredites.SelectedIndex = 0
-                                                                                       F.BoutonModifierCompte.PerformClick()
-                                                                                       F.BoutonAnnuler.PerformClick()
-                                                                                   End Sub),
-                    Poster(Of FenetreAjouterModifierUnCompteacredite)(Sub(F)
-                                                                          F.ListeZoneTexteType.Text = "BCA"
-                                                                          F.ZoneTexteCodification.Text = "C03"
-                                                                          F.ZoneTexteCompte.Text = "Tresor"
-                                                                          F.BoutonEnregistrer.PerformClick()
-                                                                      End Sub),
-                    Poster(Of FenetreAjouterModifierUnCompteacredite)(Sub(F)
-                                                                          Nom = F.ZoneTexteCompte.Text
-                                                                          F.ZoneTexteCompte.Text = "Fournisseur B"
-                                                                          F.BoutonEnregistrer.PerformClick()
-                                                                      End Sub))
+                    Repondre(Of FenetreAjouterModifierUneOperationsurCompteaCredite)(Sub(F)
+                                                                                         F.BoutonAjouterUnCompte.PerformClick()
+                                                                                         F.ListeZoneTexteComptesaCredites.SelectedIndex = 0
+                                                                                         F.BoutonModifierCompte.PerformClick()
+                                                                                         F.BoutonAnnuler.PerformClick()
+                                                                                     End Sub),
+                    Repondre(Of FenetreAjouterModifierUnCompteacredite)(Sub(F)
+                                                                            F.ListeZoneTexteType.Text = "BCA"
+                                                                            F.ZoneTexteCodification.Text = "C03"
+                                                                            F.ZoneTexteCompte.Text = "Tresor"
+                                                                            F.BoutonEnregistrer.PerformClick()
+                                                                        End Sub),
+                    Repondre(Of FenetreAjouterModifierUnCompteacredite)(Sub(F)
+                                                                            Nom = F.ZoneTexteCompte.Text
+                                                                            F.ZoneTexteCompte.Text = "Fournisseur B"
+                                                                            F.BoutonEnregistrer.PerformClick()
+                                                                        End Sub))
         Assert.Equal("Fournisseur A", Nom)
         Assert.Empty(Messages)
         Assert.Equal("Tresor", Sql("SELECT Compte FROM Comptes_a_credites WHERE Identification = '00002' AND Codification = 'C03' AND Type = 'BCA'"))
@@ -249,23 +222,23 @@ Public Class MondatsTests
         OuvrirPrincipale("00001", "00001", "2019")
         Dim Compte As String = Nothing
         Cliquer_Sur(Function(F) F.Button11, 1,
-                    Poster(Of FenetreAjouterModifierUneOperationsurCompteaCredite)(Sub(F)
-                                                                                       F.ZoneTexteMontant.Text = "300"
-                                                                                       F.BoutonEnregistrer.PerformClick()
-                                                                                       F.ListeZoneTexteComptesaCredites.SelectedIndex = 0
-                                                                                       F.ListeZoneTexteComptesaCredites.SelectedIndex = -1
-                                                                                       Compte = F.EtiquetteCompte.Text
-                                                                                       F.BoutonEnregistrer.PerformClick()
-                                                                                       F.BoutonAjouterUnCompte.PerformClick()
-                                                                                       F.BoutonAnnuler.PerformClick()
-                                                                                   End Sub),
-                    Poster(Of FenetreAjouterModifierUnCompteacredite)(Sub(F)
-                                                                          F.ListeZoneTexteType.Text = "Banque"
-                                                                          F.ZoneTexteCodification.Text = "C03"
-                                                                          F.ZoneTexteCompte.Text = "Tresor"
-                                                                          F.BoutonEnregistrer.PerformClick()
-                                                                          F.BoutonAnnuler.PerformClick()
-                                                                      End Sub))
+                    Repondre(Of FenetreAjouterModifierUneOperationsurCompteaCredite)(Sub(F)
+                                                                                         F.ZoneTexteMontant.Text = "300"
+                                                                                         F.BoutonEnregistrer.PerformClick()
+                                                                                         F.ListeZoneTexteComptesaCredites.SelectedIndex = 0
+                                                                                         F.ListeZoneTexteComptesaCredites.SelectedIndex = -1
+                                                                                         Compte = F.EtiquetteCompte.Text
+                                                                                         F.BoutonEnregistrer.PerformClick()
+                                                                                         F.BoutonAjouterUnCompte.PerformClick()
+                                                                                         F.BoutonAnnuler.PerformClick()
+                                                                                     End Sub),
+                    Repondre(Of FenetreAjouterModifierUnCompteacredite)(Sub(F)
+                                                                            F.ListeZoneTexteType.Text = "Banque"
+                                                                            F.ZoneTexteCodification.Text = "C03"
+                                                                            F.ZoneTexteCompte.Text = "Tresor"
+                                                                            F.BoutonEnregistrer.PerformClick()
+                                                                            F.BoutonAnnuler.PerformClick()
+                                                                        End Sub))
         ' A cleared choice shows "." in the account's labels.
         Assert.Equal(".", Compte)
         Assert.Equal({"Identificateur compte a credit auto. importer", "Identificateur compte a credit auto. importer", "selectionner le type compe (CPP. Order extrene. Ordre interne)"}, Messages)
