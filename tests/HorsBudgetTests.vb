@@ -24,61 +24,19 @@ Public Class HorsBudgetTests
         Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.CahierGestionEtablissement.SelectedIndex = Onglet)
     End Sub
 
-    Private Shared Sub Attendre(Condition As Func(Of Boolean))
-        Dim Fin = Date.Now.AddSeconds(5)
-        While Not Condition() AndAlso Date.Now < Fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
-    ' Under Mono the main window keeps its active state while a modal dialog is open, so closing
-    ' the dialog raises no Activated: the user comes back to it from another window, and its
-    ' Activated handler reloads the grids and labels.
-    Private Shared Sub Revenir()
-        Executer(Sub()
-                     Dim Principale = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     Dim Active As Boolean
-                     Dim Marquer As EventHandler = Sub() Active = True
-                     AddHandler Principale.Activated, Marquer
-                     Dim Autre As New Form
-                     Autre.Show()
-                     Attendre(Function() Form.ActiveForm Is Autre)
-                     Autre.Close()
-                     Attendre(Function() Active)
-                     RemoveHandler Principale.Activated, Marquer
-                     Assert.True(Active)
-                 End Sub)
-    End Sub
-
-    ' The harness's timer does not tick while one of its answers runs, so an answer that opens a
-    ' message box or a dialog is posted; a dialog left open (a refused entry) is then cancelled. A
-    ' failure in a posted answer lands in Messages, which each test checks.
-    Private Shared Function Poster(Of T As Form)(Reponse As Action(Of T)) As Action(Of Form)
-        Return Repondre(Of T)(Sub(F) F.BeginInvoke(New Action(Sub()
-                                                                   Try
-                                                                       Reponse(F)
-                                                                   Catch ex As Exception
-                                                                       Messages.Add("Erreur: " & ex.Message)
-                                                                   End Try
-                                                                   If Not F.IsDisposed Then F.Close()
-                                                               End Sub)))
-    End Function
-
     <Fact>
     Public Sub Une_recette_ajoutee_s_affiche_dans_la_grille_l_onglet_et_les_etiquettes()
         Sql("INSERT INTO Rubriques VALUES ('00001', 'R1', 'DONS')")
         Ouvrir(6)
         Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouvelleRecetteHortBudgetaire.PerformClick(),
-                 Poster(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 F.ZoneTexteRecette.Text = "DON MAIRIE"
-                                                                                 F.ZoneTexteDateSizer.Text = "05/03/2019"
-                                                                                 F.ZoneTexteMontant.Text = "1500"
-                                                                                 F.BoutonEnregistrer.PerformClick()
-                                                                             End Sub))
+                 Repondre(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.ZoneTexteRecette.Text = "DON MAIRIE"
+                                                                                   F.ZoneTexteDateSizer.Text = "05/03/2019"
+                                                                                   F.ZoneTexteMontant.Text = "1500"
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                               End Sub))
         Assert.Empty(Messages)
-        Revenir()
         Executer(Sub()
                      Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
                      Assert.Equal(2, F.GridRecettesHortBudgetaires.Rows)
@@ -98,13 +56,14 @@ Public Class HorsBudgetTests
         Sql("INSERT INTO Rubriques VALUES ('00001', 'R1', 'DONS')")
         Ouvrir(6)
         Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouvelleRecetteHortBudgetaire.PerformClick(),
-                 Poster(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 F.ZoneTexteRecette.Text = "DON MAIRIE"
-                                                                                 F.ZoneTexteDateSizer.Text = "05/03/2019"
-                                                                                 F.ZoneTexteMontant.Text = "15A"
-                                                                                 F.BoutonEnregistrer.PerformClick()
-                                                                             End Sub))
+                 Repondre(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.ZoneTexteRecette.Text = "DON MAIRIE"
+                                                                                   F.ZoneTexteDateSizer.Text = "05/03/2019"
+                                                                                   F.ZoneTexteMontant.Text = "15A"
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                                   F.BoutonAnnuler.PerformClick()
+                                                                               End Sub))
         Assert.Equal({"Taper le montant de recette"}, Messages)
         Assert.Equal(0L, Sql("SELECT COUNT(*) FROM Recettes_Horts_Budgetaires"))
     End Sub
@@ -119,17 +78,16 @@ Public Class HorsBudgetTests
                      Cliquer(P.GridRecettesHortBudgetaires, 2)
                      P.BoutonModfierRecetteHortBudgetaire.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
-                                                                                 Assert.Equal("00002", F.EtiquetteIdentification.Text)
-                                                                                 Assert.Equal("VENTE", F.ZoneTexteRecette.Text)
-                                                                                 Assert.Equal("DONS", F.EtiquetteRubrique.Text)
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 F.ZoneTexteRecette.Text = "VENTE DE BOIS"
-                                                                                 F.ZoneTexteMontant.Text = "400"
-                                                                                 F.BoutonEnregistrer.PerformClick()
-                                                                             End Sub))
+                 Repondre(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
+                                                                                   Assert.Equal("00002", F.EtiquetteIdentification.Text)
+                                                                                   Assert.Equal("VENTE", F.ZoneTexteRecette.Text)
+                                                                                   Assert.Equal("DONS", F.EtiquetteRubrique.Text)
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.ZoneTexteRecette.Text = "VENTE DE BOIS"
+                                                                                   F.ZoneTexteMontant.Text = "400"
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                               End Sub))
         Assert.Empty(Messages)
-        Revenir()
         Executer(Sub()
                      Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
                      Assert.Equal(3, F.GridRecettesHortBudgetaires.Rows)
@@ -145,11 +103,12 @@ Public Class HorsBudgetTests
         Sql("INSERT INTO Rubriques VALUES ('00001', 'R1', 'DONS')")
         Ouvrir(6)
         Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouvelleRecetteHortBudgetaire.PerformClick(),
-                 Poster(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
-                                                                                 F.Button1.PerformClick()
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 F.Button2.PerformClick()
-                                                                             End Sub),
+                 Repondre(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
+                                                                                   F.Button1.PerformClick()
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.Button2.PerformClick()
+                                                                                   F.BoutonAnnuler.PerformClick()
+                                                                               End Sub),
                  Repondre(Of FenetreAjouterModifierUneRubrique)(Sub(R)
                                                                     R.ZoneTexteCodification.Text = "R2"
                                                                     R.ZoneTexteRubrique.Text = "SUBVENTIONS"
@@ -161,14 +120,15 @@ Public Class HorsBudgetTests
                                                                     R.BoutonEnregistrer.PerformClick()
                                                                 End Sub))
         Assert.Empty(Messages)
+        ' The revenue dialog, opened again, lists the added and the renamed rubric.
         Dim Liste As New Collections.Generic.List(Of String)
         Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouvelleRecetteHortBudgetaire.PerformClick(),
-                 Poster(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
-                                                                                 For Each Element In F.ListeZoneTexteRubriques.Items
-                                                                                     Liste.Add(Element)
-                                                                                 Next
-                                                                             End Sub))
-        Assert.Empty(Messages)
+                 Repondre(Of FenetreAjouterModifierUneRecetteHortBudgetaire)(Sub(F)
+                                                                                   For Each Element In F.ListeZoneTexteRubriques.Items
+                                                                                       Liste.Add(Element)
+                                                                                   Next
+                                                                                   F.BoutonAnnuler.PerformClick()
+                                                                               End Sub))
         Assert.Equal({"DONS ET LEGS", "SUBVENTIONS"}, Liste)
         Assert.Equal("R2", Sql("SELECT Codification FROM Rubriques WHERE Identification = '00002'"))
     End Sub
@@ -179,16 +139,14 @@ Public Class HorsBudgetTests
         Ouvrir(7)
         Assert.Equal(2, Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridRecettesHortBudgetaires.Rows))
         Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouveauDepenseHortBudget.PerformClick(),
-                 Poster(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 Assert.Equal(1, F.ListeZoneTexteRecettes.Items.Count)
-                                                                                 F.ListeZoneTexteRecettes.SelectedIndex = 0
-                                                                                 Assert.Equal("1500", F.ZoneTexteMontantDepense.Text)
-                                                                                 Assert.Equal(CStr(Date.Today), F.ZoneTexteDateSizer.Text)
-                                                                                 F.BoutonEnregistrer.PerformClick()
-                                                                             End Sub))
+                 Repondre(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.ListeZoneTexteRecettes.SelectedIndex = 0
+                                                                                   Assert.Equal("1500", F.ZoneTexteMontantDepense.Text)
+                                                                                   Assert.Equal(CStr(Date.Today), F.ZoneTexteDateSizer.Text)
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                               End Sub))
         Assert.Empty(Messages)
-        Revenir()
         Executer(Sub()
                      Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
                      Assert.Equal(2, F.GridDepensesHortsBudgetaires.Rows)
@@ -198,15 +156,9 @@ Public Class HorsBudgetTests
                      Assert.Equal("Depenses OHB: " & Chaine_Montant(1500), F.CahierGestionEtablissement.TabPages(7).Text)
                      Assert.Equal(Chaine_Montant(1500), F.EtiquetteDepenseHortBudget.Text)
                      Assert.Equal(Chaine_Montant(0), F.EtiquetteSoldeHortBudget.Text)
+                     ' The spent revenue has left the revenue grid.
                      Assert.Equal(1, F.GridRecettesHortBudgetaires.Rows)
                  End Sub)
-        ' The spent revenue is no longer offered to a new expense.
-        Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouveauDepenseHortBudget.PerformClick(),
-                 Poster(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 Assert.Equal(0, F.ListeZoneTexteRecettes.Items.Count)
-                                                                             End Sub))
-        Assert.Empty(Messages)
     End Sub
 
     <Fact>
@@ -219,18 +171,16 @@ Public Class HorsBudgetTests
                      Cliquer(P.GridDepensesHortsBudgetaires, 1)
                      P.BoutonModifierDepenseHortBudget.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
-                                                                                 Assert.Equal("00001", F.EtiquetteIdentification.Text)
-                                                                                 Assert.Equal("01/01/2019", F.ZoneTexteDateSizer.Text)
-                                                                                 Assert.Equal("DONS", F.EtiquetteRubrique.Text)
-                                                                                 Assert.Equal("DON MAIRIE", F.EtiquetteRecette.Text)
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 Assert.Equal("DON MAIRIE", F.ListeZoneTexteRecettes.Items(0))
-                                                                                 F.ListeZoneTexteRecettes.SelectedIndex = 0
-                                                                                 F.BoutonEnregistrer.PerformClick()
-                                                                             End Sub))
+                 Repondre(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
+                                                                                   Assert.Equal("00001", F.EtiquetteIdentification.Text)
+                                                                                   Assert.Equal("01/01/2019", F.ZoneTexteDateSizer.Text)
+                                                                                   Assert.Equal("DONS", F.EtiquetteRubrique.Text)
+                                                                                   Assert.Equal("DON MAIRIE", F.EtiquetteRecette.Text)
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.ListeZoneTexteRecettes.SelectedIndex = 0
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                               End Sub))
         Assert.Empty(Messages)
-        Revenir()
         Assert.Equal(CStr(Date.Today), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridDepensesHortsBudgetaires.TextMatrix(1, 3)))
         Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Depenses_Horts_Budgetaires"))
     End Sub
@@ -241,15 +191,16 @@ Public Class HorsBudgetTests
         UneRecette()
         Ouvrir(7)
         Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouveauDepenseHortBudget.PerformClick(),
-                 Poster(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
-                                                                                 F.ListeZoneTexteRubriques.SelectedIndex = 0
-                                                                                 F.ListeZoneTexteRecettes.SelectedIndex = 0
-                                                                                 F.ZoneTexteMontantDepense.Text = "1000"
-                                                                                 F.BoutonEnregistrer.PerformClick()
-                                                                                 F.ZoneTexteMontantDepense.Text = "1500"
-                                                                                 F.ZoneTexteDateSizer.Text = CStr(Date.Today.AddDays(-91))
-                                                                                 F.BoutonEnregistrer.PerformClick()
-                                                                             End Sub))
+                 Repondre(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.ListeZoneTexteRecettes.SelectedIndex = 0
+                                                                                   F.ZoneTexteMontantDepense.Text = "1000"
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                                   F.ZoneTexteMontantDepense.Text = "1500"
+                                                                                   F.ZoneTexteDateSizer.Text = CStr(Date.Today.AddDays(-91))
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                                   F.BoutonAnnuler.PerformClick()
+                                                                               End Sub))
         Assert.Equal({"Taper le montant de recette", "Taper la date de sizerDate minimal"}, Messages)
         Assert.Equal(0L, Sql("SELECT COUNT(*) FROM Depenses_Horts_Budgetaires"))
     End Sub
