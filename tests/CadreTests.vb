@@ -24,7 +24,7 @@ Public Class CadreTests
         End Get
     End Property
 
-    ' Pumps the UI thread until the condition holds (the window manager's activations arrive late).
+    ' Pumps the UI thread until the condition holds (the window manager's activation arrives late).
     Private Sub Attendre(Condition As Func(Of Boolean), Optional Secondes As Integer = 5)
         Dim Fin As Date = Date.Now.AddSeconds(Secondes)
         While Not Condition() AndAlso Date.Now < Fin
@@ -33,65 +33,37 @@ Public Class CadreTests
         End While
     End Sub
 
-    ' An answer whose body runs from the dialog's own message loop rather than from the harness's
-    ' timer tick (Mono fires no tick inside a tick), so that the MsgBoxes and nested dialogs it
-    ' opens are answered in turn. BeginInvoke keeps a body's exception: Jouer throws it.
-    Private ErreurReponse As Exception
-
-    Private Function Ensuite(Of T As Form)(Corps As Action(Of T)) As Action(Of Form)
-        Return Repondre(Of T)(Sub(F) F.BeginInvoke(New Action(Sub()
-                                                                   Try
-                                                                       Corps(CType(F, T))
-                                                                   Catch ex As Exception
-                                                                       ErreurReponse = ex
-                                                                       F.Close()
-                                                                   End Try
-                                                               End Sub)))
-    End Function
-
-    Private Sub Jouer(Action As Action, ParamArray Reponses() As Action(Of Form))
-        ErreurReponse = Nothing
-        Executer(Action, Reponses)
-        If ErreurReponse IsNot Nothing Then Throw New Exception(ErreurReponse.Message, ErreurReponse)
-    End Sub
-
-    ' Under Mono a window that opened a modal dialog is disabled meanwhile and stays "active", so
-    ' it gets no Activated when the dialog closes, where Windows raises one. A user brings it
-    ' about by switching to another window and back; this does that.
-    Private Sub Reactiver(F As Form)
-        Dim Activee As Boolean
-        Dim Marque As EventHandler = Sub() Activee = True
-        AddHandler F.Activated, Marque
-        Using Autre As New Form
-            Autre.Show()
-            Attendre(Function() Activee OrElse Form.ActiveForm Is Autre)
-            Autre.Close()
-        End Using
-        Attendre(Function() Activee)
-        RemoveHandler F.Activated, Marque
-    End Sub
-
     Private Function Liste(Zone As ComboBox) As String()
         Return Zone.Items.Cast(Of Object).Select(Function(x) CStr(x)).ToArray()
     End Function
 
-    ' Closes a dialog that the main window's Activated would open again, and the main window.
-    Private Sub FermerAvecPrincipale(F As Form)
+    ' What a list shows once its window has handled what is pending (the re-activation that
+    ' follows the closing of a dialog it opened).
+    Private Function ListeAffichee(Zone As ComboBox) As String()
+        Application.DoEvents()
+        Return Liste(Zone)
+    End Function
+
+    ' Leaves the main window as "Appiquer" leaves it, behind the trial check (an establishment and
+    ' year 2019), and closes the selection: the main window's next activation then reloads its
+    ' lists instead of opening the selection again.
+    Private Sub FermerCommeAppiquer(F As Form)
+        Principale.EtiquetteID_Etablissement.Text = "00001"
+        Principale.EtiquetteAnneGestion.Text = "2019"
         F.Close()
-        Dim P = Principale
-        P.BeginInvoke(New Action(AddressOf P.Close))
     End Sub
 
     ' Runs this test method again in a child process (its scenario ends the process with End) and
     ' returns what it printed.
     Private Function LancerEnfant(Methode As String) As String
         Dim Info As New ProcessStartInfo("mono", "xunit.console.exe Tests.dll -method Tests.CadreTests." & Methode & " -noshadow") With {
-            .WorkingDirectory = Application.StartupPath, .UseShellExecute = False, .RedirectStandardOutput = True}
+            .WorkingDirectory = Application.StartupPath, .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Info.EnvironmentVariables(Enfant) = "1"
         Using P As Process = Process.Start(Info)
+            Dim Erreurs = P.StandardError.ReadToEndAsync()
             Dim Sortie As String = P.StandardOutput.ReadToEnd()
             P.WaitForExit()
-            Assert.True(P.ExitCode = 0, Sortie)
+            Assert.True(P.ExitCode = 0, Sortie & Left(Erreurs.Result, 3000))
             Return Sortie
         End Using
     End Function
@@ -110,17 +82,17 @@ Public Class CadreTests
     <Fact>
     Public Sub La_connexion_refuse_un_champ_vide_et_un_mauvais_mot_de_passe_puis_laisse_entrer()
         Dim Nom As String = Nothing
-        Jouer(Sub() Principale.Show(),
-                 Ensuite(Of FenetreConnexionUtilisateur)(Sub(F)
+        Executer(Sub() Principale.Show(),
+                 Repondre(Of FenetreConnexionUtilisateur)(Sub(F)
                                                               F.ZoneTexteNom.Text = "" : F.BoutonEnregistrer.PerformClick()
                                                               F.ZoneTexteNom.Text = "Admin" : F.ZoneTextePrenom.Text = "" : F.BoutonEnregistrer.PerformClick()
                                                               F.ZoneTextePrenom.Text = "Admin" : F.ZoneTexteMotdePasse.Text = "" : F.BoutonEnregistrer.PerformClick()
                                                               F.ZoneTexteMotdePasse.Text = "Faux" : F.BoutonEnregistrer.PerformClick()
                                                               F.ZoneTexteMotdePasse.Text = "Admin" : F.BoutonEnregistrer.PerformClick()
                                                           End Sub),
-                 Ensuite(Of FenetreSelectionnerUnEtablissement)(Sub(F)
+                 Repondre(Of FenetreSelectionnerUnEtablissement)(Sub(F)
                                                                      Nom = Principale.EtiquetteNomUtilisateur.Text
-                                                                     FermerAvecPrincipale(F)
+                                                                     FermerCommeAppiquer(F)
                                                                  End Sub))
         Assert.Equal({"Taper le nom de l'utilisateur", "Taper le prenom de l'utilisateur", "Taper le mot de passe", "Utilisateur invalide"}, Messages)
         Assert.Equal("Admin", Nom)
@@ -136,8 +108,8 @@ Public Class CadreTests
             Return
         End If
         ImprimerLesMessagesALaSortie()
-        Jouer(Sub() Principale.Show(),
-                 Ensuite(Of FenetreConnexionUtilisateur)(Sub(F) F.BoutonAnnuler.PerformClick()))
+        Executer(Sub() Principale.Show(),
+                 Repondre(Of FenetreConnexionUtilisateur)(Sub(F) F.BoutonAnnuler.PerformClick()))
         Console.WriteLine(FinAtteinte)
     End Sub
 
@@ -150,15 +122,15 @@ Public Class CadreTests
         OuvrirPrincipale("00001", "00002", "2019")
         Dim Noms As String() = Nothing, Ids As String() = Nothing, Etiquettes As String() = Nothing
         Dim EtablissementPrincipale As String = Nothing
-        Jouer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
-                 Ensuite(Of FenetreSelectionnerUnEtablissement)(Sub(F)
+        Executer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
+                 Repondre(Of FenetreSelectionnerUnEtablissement)(Sub(F)
                                                                      EtablissementPrincipale = Principale.EtiquetteID_Etablissement.Text
                                                                      Noms = Liste(F.ListeZoneTexteEtablissements)
                                                                      Ids = Liste(F.ListeZoneTexteID_Etablissements)
                                                                      F.ListeZoneTexteEtablissements.SelectedIndex = 2
                                                                      Etiquettes = {F.EtiquetteIdentification.Text, F.EtiquetteCodification.Text, F.EtiquetteEtablissement.Text, F.EtiquetteAdresse.Text, F.EtiquetteCompteGeneral.Text, F.EtiquetteId_Minister.Text, F.EtiquetteMinister.Text}
                                                                      F.BoutonValider.PerformClick()
-                                                                     FermerAvecPrincipale(F)
+                                                                     FermerCommeAppiquer(F)
                                                                  End Sub))
         Assert.Equal(".", EtablissementPrincipale)
         Assert.Equal({"COLLEGE A", "LYCEE Z", "HOPITAL B"}, Noms)
@@ -178,8 +150,8 @@ Public Class CadreTests
         End If
         SemerMinistersEtEtablissements()
         OuvrirPrincipale("00001", "00002", "2019")
-        Jouer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
-                 Ensuite(Of FenetreSelectionnerUnEtablissement)(Sub(F)
+        Executer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
+                 Repondre(Of FenetreSelectionnerUnEtablissement)(Sub(F)
                                                                     F.ListeZoneTexteEtablissements.SelectedIndex = 1
                                                                     F.ListeZoneTexteAnneGestion.SelectedIndex = 0
                                                                     F.BoutonValider.PerformClick()
@@ -213,28 +185,29 @@ Public Class CadreTests
         Sql("INSERT INTO Etablissements VALUES ('00001', '00001', 'L01', 'LYCEE A', 'ORAN', '4001')")
         OuvrirPrincipale("00001", "00001", "2019")
         Dim ApresAjout As String() = Nothing, ApresModification As String() = Nothing, Charge As String = Nothing
-        Jouer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
-                 Ensuite(Of FenetreSelectionnerUnEtablissement)(Sub(S)
+        Executer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
+                 Repondre(Of FenetreSelectionnerUnEtablissement)(Sub(S)
                                                                      S.Button2.PerformClick()
                                                                      S.Button1.PerformClick()
-                                                                     Reactiver(S)
-                                                                     ApresAjout = Liste(S.ListeZoneTexteEtablissements)
+                                                                     ApresAjout = ListeAffichee(S.ListeZoneTexteEtablissements)
                                                                      S.ListeZoneTexteEtablissements.SelectedIndex = Array.IndexOf(ApresAjout, "LYCEE A")
                                                                      S.Button2.PerformClick()
-                                                                     Reactiver(S)
-                                                                     ApresModification = Liste(S.ListeZoneTexteEtablissements)
-                                                                     FermerAvecPrincipale(S)
+                                                                     ApresModification = ListeAffichee(S.ListeZoneTexteEtablissements)
+                                                                     FermerCommeAppiquer(S)
                                                                  End Sub),
-                 Ensuite(Of FenetreAjouterModifierUnEtablissement)(Sub(E)
+                 Repondre(Of FenetreAjouterModifierUnEtablissement)(Sub(E)
                                                                         E.ListeZoneTexteMinisters.SelectedIndex = 0
                                                                         E.ZoneTexteEtablissement.Text = "COLLEGE C"
                                                                         E.ZoneTexteAdresse.Text = "BLIDA"
                                                                         E.ZoneTexteCompteGeneral.Text = "4002"
                                                                         E.BoutonEnregistrer.PerformClick()
+                                                                        ' Closing the refusal re-activates the dialog, which reloads its
+                                                                        ' ministry lists: the ministry is picked again.
+                                                                        E.ListeZoneTexteMinisters.SelectedIndex = 0
                                                                         E.ZoneTexteCodification.Text = "C02"
                                                                         E.BoutonEnregistrer.PerformClick()
                                                                     End Sub),
-                 Ensuite(Of FenetreAjouterModifierUnEtablissement)(Sub(E)
+                 Repondre(Of FenetreAjouterModifierUnEtablissement)(Sub(E)
                                                                         Charge = E.ZoneTexteCodification.Text & " " & E.ZoneTexteEtablissement.Text & " " & E.EtiquetteMinister.Text
                                                                         E.ZoneTexteEtablissement.Text = "LYCEE B"
                                                                         E.BoutonEnregistrer.PerformClick()
@@ -255,28 +228,26 @@ Public Class CadreTests
         Sql("INSERT INTO Ministers (Identification, Minister) VALUES ('00001', 'EDUCATION')")
         OuvrirPrincipale("00001", "00001", "2019")
         Dim ApresAjout As String() = Nothing, ApresModification As String() = Nothing, Charge As String = Nothing
-        Jouer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
-                 Ensuite(Of FenetreSelectionnerUnEtablissement)(Sub(S)
+        Executer(Sub() Principale.BoutonChangerEtablissement.PerformClick(),
+                 Repondre(Of FenetreSelectionnerUnEtablissement)(Sub(S)
                                                                      S.Button1.PerformClick()
-                                                                     FermerAvecPrincipale(S)
+                                                                     FermerCommeAppiquer(S)
                                                                  End Sub),
-                 Ensuite(Of FenetreAjouterModifierUnEtablissement)(Sub(E)
+                 Repondre(Of FenetreAjouterModifierUnEtablissement)(Sub(E)
                                                                         E.Button2.PerformClick()
                                                                         E.Button1.PerformClick()
-                                                                        Reactiver(E)
-                                                                        ApresAjout = Liste(E.ListeZoneTexteMinisters)
+                                                                        ApresAjout = ListeAffichee(E.ListeZoneTexteMinisters)
                                                                         E.ListeZoneTexteMinisters.SelectedIndex = 1
                                                                         E.Button2.PerformClick()
-                                                                        Reactiver(E)
-                                                                        ApresModification = Liste(E.ListeZoneTexteMinisters)
+                                                                        ApresModification = ListeAffichee(E.ListeZoneTexteMinisters)
                                                                         E.Close()
                                                                     End Sub),
-                 Ensuite(Of FenetreAjouterModifierUnMinister)(Sub(M)
+                 Repondre(Of FenetreAjouterModifierUnMinister)(Sub(M)
                                                                    M.BoutonEnregistrer.PerformClick()
                                                                    M.ZoneTexteMinister.Text = "SANTE"
                                                                    M.BoutonEnregistrer.PerformClick()
                                                                End Sub),
-                 Ensuite(Of FenetreAjouterModifierUnMinister)(Sub(M)
+                 Repondre(Of FenetreAjouterModifierUnMinister)(Sub(M)
                                                                    Charge = M.EtiquetteIdentification.Text & " " & M.ZoneTexteMinister.Text
                                                                    M.ZoneTexteMinister.Text = "SANTE PUBLIQUE"
                                                                    M.BoutonEnregistrer.PerformClick()
@@ -294,8 +265,8 @@ Public Class CadreTests
     Public Sub Changer_d_utilisateur_rouvre_la_connexion_qui_accepte_l_utilisateur()
         OuvrirPrincipale("00001", "00001", "2019")
         Dim Titre As String = Nothing
-        Jouer(Sub() Principale.Button1.PerformClick(),
-                 Ensuite(Of FenetreConnexionUtilisateur)(Sub(F)
+        Executer(Sub() Principale.Button1.PerformClick(),
+                 Repondre(Of FenetreConnexionUtilisateur)(Sub(F)
                                                               Titre = F.EtiquetteFenetre.Text
                                                               F.BoutonEnregistrer.PerformClick()
                                                           End Sub))
