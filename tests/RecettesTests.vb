@@ -18,43 +18,6 @@ Public Class RecettesTests
         Return Date.Today.AddDays(Decalage).ToString("dd/MM/yyyy")
     End Function
 
-    Private Shared Sub Attendre(Condition As Func(Of Boolean))
-        Dim Fin = Date.Now.AddSeconds(5)
-        While Not Condition() AndAlso Date.Now < Fin
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
-    ' Under Mono a window disabled by a modal dialog keeps its active state, so closing the dialog
-    ' does not raise the main window's Activated again: its grids reload when the user comes back
-    ' to it from another window, as here.
-    Private Shared Sub Revenir()
-        Executer(Sub()
-                     Dim Principale = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     Dim Active As Boolean
-                     Dim Marquer As EventHandler = Sub() Active = True
-                     AddHandler Principale.Activated, Marquer
-                     Dim Autre As New Form
-                     Autre.Show()
-                     Attendre(Function() Form.ActiveForm Is Autre)
-                     Autre.Close()
-                     Attendre(Function() Active)
-                     RemoveHandler Principale.Activated, Marquer
-                     Assert.True(Active)
-                 End Sub)
-    End Sub
-
-    ' The harness answers each dialog from a timer that does not tick again while its own tick runs,
-    ' so an answer posts its work: a message box or dialog that it opens is then answered too.
-    Private Shared Function Poster(Of T As Form)(Reponse As Action(Of T)) As Action(Of Form)
-        Return Repondre(Of T)(Sub(F) F.BeginInvoke(New Action(Sub()
-                                                                   Reponse(F)
-                                                                   ' A refused entry leaves the dialog open: the user cancels it.
-                                                                   If Not F.IsDisposed Then F.Close()
-                                                               End Sub)))
-    End Function
-
     Private Shared Sub Remplir(F As FenetreAjouterModifierUnTitrePerceptionEmis, Chapitre As Integer, Titre As String, Numero As String, DateTitre As String, Montant As String)
         F.ListeZoneTexteChapitresRecettes.SelectedIndex = Chapitre
         F.ZoneTexteTitrePerceptionEmis.Text = Titre
@@ -71,13 +34,12 @@ Public Class RecettesTests
                      F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
                      F.BoutonAjouterTitredePerceptionEmis.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
-                                                                            Remplir(T, 1, "LOYER MARS", "12", Jour(0), "1500")
-                                                                            T.BoutonEnregistrer.PerformClick()
-                                                                        End Sub))
+                 Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                              Remplir(T, 1, "LOYER MARS", "12", Jour(0), "1500")
+                                                                              T.BoutonEnregistrer.PerformClick()
+                                                                          End Sub))
         Assert.Empty(Messages)
         Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis"))
-        Revenir()
         Executer(Sub()
                      Dim G = Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis
                      Assert.Equal(2, G.Rows)
@@ -99,17 +61,37 @@ Public Class RecettesTests
                      Cliquer(F.GridTitresPerceptionsEmis, 1)
                      F.BoutonModifierTitrePercetionEmis.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
-                                                                            Chapitre = T.ListeZoneTexteChapitresRecettes.Text
-                                                                            T.ZoneTexteMontant.Text = "1200"
-                                                                            T.BoutonEnregistrer.PerformClick()
-                                                                        End Sub))
+                 Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                              Chapitre = T.ListeZoneTexteChapitresRecettes.Text
+                                                                              T.ZoneTexteMontant.Text = "1200"
+                                                                              T.BoutonEnregistrer.PerformClick()
+                                                                          End Sub))
         Assert.Empty(Messages)
         Assert.Equal("LOYERS", Chapitre)
         Assert.Equal("00002", Sql("SELECT ID_ChapitreRecette FROM Titres_Perceptions_Emis WHERE Identification = '00001'"))
         Assert.Equal(1200.0, Sql("SELECT Montant FROM Titres_Perceptions_Emis WHERE Identification = '00001'"))
-        Revenir()
         Assert.Equal(Chaine_Montant(1200), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
+    End Sub
+
+    <Fact>
+    Public Sub Choisir_un_titre_montre_ses_recouvrements_et_annulations()
+        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000), ('00002', '00001', '00001', 2, @p0, 'VENTE', 500)", Aujourdhui)
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400), ('00002', '00001', '00002', @p0, 100)", Aujourdhui)
+        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 7, @p0, 300)", Aujourdhui)
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Dim G = F.GridRecouvrementsTitrePerceptionEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 2)
+                     Assert.Equal(2, G.Rows)
+                     Assert.Equal(Chaine_Montant(100), G.TextMatrix(1, 5))
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     Assert.Equal(3, G.Rows)
+                     Assert.Equal({"RECOUVREMENT", Chaine_Montant(400)}, {G.TextMatrix(1, 2), G.TextMatrix(1, 5)})
+                     Assert.Equal({"TITRE D'ANNULATION", "7", Chaine_Montant(300)}, {G.TextMatrix(2, 2), G.TextMatrix(2, 3), G.TextMatrix(2, 5)})
+                 End Sub)
     End Sub
 
     <Fact>
@@ -121,23 +103,19 @@ Public Class RecettesTests
                      F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
                      F.BoutonAjouterRecouvrement.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
-                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
-                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
-                                                                     R.ZoneTexteDateRecouvrement.Text = Jour(0)
-                                                                     R.ZoneTexteMontant.Text = "400"
-                                                                     R.BoutonEnregistrer.PerformClick()
-                                                                 End Sub))
+                 Repondre(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                       R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                       R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                       R.ZoneTexteDateRecouvrement.Text = Jour(0)
+                                                                       R.ZoneTexteMontant.Text = "400"
+                                                                       R.BoutonEnregistrer.PerformClick()
+                                                                   End Sub))
         Assert.Empty(Messages)
         Assert.Equal(400.0, Sql("SELECT Montant FROM Recouvrements WHERE ID_TitrePerceptionEmis = '00001' AND ID_Etablissement = '00001'"))
-        Revenir()
         Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     Assert.Equal(Chaine_Montant(400), F.GridTitresPerceptionsEmis.TextMatrix(1, 7))
-                     Assert.Equal(Chaine_Montant(600), F.GridTitresPerceptionsEmis.TextMatrix(1, 8))
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     Cliquer(F.GridTitresPerceptionsEmis, 1)
-                     Assert.Equal(Chaine_Montant(400), F.GridRecouvrementsTitrePerceptionEmis.TextMatrix(1, 5))
+                     Dim G = Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis
+                     Assert.Equal(Chaine_Montant(400), G.TextMatrix(1, 7))
+                     Assert.Equal(Chaine_Montant(600), G.TextMatrix(1, 8))
                  End Sub)
     End Sub
 
@@ -153,17 +131,16 @@ Public Class RecettesTests
                      Cliquer(F.GridRecouvrementsTitrePerceptionEmis, 1)
                      F.BoutonModifierRecouvrementTitreAnnulation.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
-                                                                     Assert.Equal("400", R.ZoneTexteMontant.Text)
-                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
-                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
-                                                                     R.ZoneTexteMontant.Text = "700"
-                                                                     R.BoutonEnregistrer.PerformClick()
-                                                                 End Sub))
+                 Repondre(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                       Assert.Equal("400", R.ZoneTexteMontant.Text)
+                                                                       R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                       R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                       R.ZoneTexteMontant.Text = "700"
+                                                                       R.BoutonEnregistrer.PerformClick()
+                                                                   End Sub))
         Assert.Empty(Messages)
         Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Recouvrements"))
         Assert.Equal(700.0, Sql("SELECT Montant FROM Recouvrements WHERE Identification = '00001'"))
-        Revenir()
         Assert.Equal(Chaine_Montant(300), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
     End Sub
 
@@ -183,19 +160,18 @@ Public Class RecettesTests
                      Cliquer(F.GridTitresPerceptionsEmis, 1)
                      F.BoutonTitreAnnulation.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnTitreAnnulation)(Sub(A)
-                                                                        Reste = A.EtiquetteMontantReste.Text
-                                                                        A.ZoneTexteNumero.Text = "2"
-                                                                        A.ZoneTexteDateTitre.Text = Jour(0)
-                                                                        A.ZoneTexteMontant.Text = "500"
-                                                                        A.BoutonEnregistrer.PerformClick()
-                                                                    End Sub))
+                 Repondre(Of FenetreAjouterModifierUnTitreAnnulation)(Sub(A)
+                                                                          Reste = A.EtiquetteMontantReste.Text
+                                                                          A.ZoneTexteNumero.Text = "2"
+                                                                          A.ZoneTexteDateTitre.Text = Jour(0)
+                                                                          A.ZoneTexteMontant.Text = "500"
+                                                                          A.BoutonEnregistrer.PerformClick()
+                                                                      End Sub))
         Assert.Empty(Messages)
         Assert.Equal("300", Reste)
         Assert.Equal(500.0, Sql("SELECT Montant FROM Titres_Annulations WHERE Identification = '00002' AND ID_TitrePerceptionEmis = '00001'"))
         Assert.Equal(-200.0, Sql("SELECT Montant FROM Recouvrements WHERE Identification = '00002' AND ID_TitrePerceptionEmis = '00001'"))
         Assert.Equal(200.0, Sql("SELECT Montant FROM Recettes_Horts_Budgetaires WHERE ID_Etablissement = '00001' AND ID_Rubrique = '00001'"))
-        Revenir()
         ' The title is settled now, so the titles grid no longer lists it.
         Assert.Equal(1, Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.Rows))
     End Sub
@@ -210,16 +186,19 @@ Public Class RecettesTests
                      F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
                      F.BoutonAjouterTitredePerceptionEmis.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T) T.Button1.PerformClick()),
-                 Poster(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
-                                                                        For Each Article In C.ListeZoneTexteArticlesBudgetaires.Items
-                                                                            Articles &= Article & ";"
-                                                                        Next
-                                                                        C.ListeZoneTexteArticlesBudgetaires.SelectedIndex = 0
-                                                                        C.ZoneTexteCodification.Text = "72"
-                                                                        C.ZoneTexteChapitreRecette.Text = "SUBVENTIONS"
-                                                                        C.BoutonEnregistrer.PerformClick()
-                                                                    End Sub))
+                 Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                              T.Button1.PerformClick()
+                                                                              T.BoutonAnnuler.PerformClick()
+                                                                          End Sub),
+                 Repondre(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
+                                                                          For Each Article In C.ListeZoneTexteArticlesBudgetaires.Items
+                                                                              Articles &= Article & ";"
+                                                                          Next
+                                                                          C.ListeZoneTexteArticlesBudgetaires.SelectedIndex = 0
+                                                                          C.ZoneTexteCodification.Text = "72"
+                                                                          C.ZoneTexteChapitreRecette.Text = "SUBVENTIONS"
+                                                                          C.BoutonEnregistrer.PerformClick()
+                                                                      End Sub))
         Assert.Empty(Messages)
         Assert.Equal("VENTE PRODUITS;Recette etablissement;", Articles)
         Assert.Equal("00001", Sql("SELECT ID_ArticleBudgetaire FROM Chapitres_Recettes WHERE Identification = '00003' AND ID_Minister = '00001' AND Codification = '72' AND ChapitreRecette = 'SUBVENTIONS'"))
@@ -236,15 +215,16 @@ Public Class RecettesTests
                      F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
                      F.BoutonAjouterTitredePerceptionEmis.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
-                                                                            T.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
-                                                                            T.Button2.PerformClick()
-                                                                        End Sub),
-                 Poster(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
-                                                                        Article = C.ListeZoneTexteArticlesBudgetaires.Text
-                                                                        C.ZoneTexteChapitreRecette.Text = "LOYERS ET CHARGES"
-                                                                        C.BoutonEnregistrer.PerformClick()
-                                                                    End Sub))
+                 Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                              T.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                              T.Button2.PerformClick()
+                                                                              T.BoutonAnnuler.PerformClick()
+                                                                          End Sub),
+                 Repondre(Of FenetreAjouterModifierUnChapitreRecette)(Sub(C)
+                                                                          Article = C.ListeZoneTexteArticlesBudgetaires.Text
+                                                                          C.ZoneTexteChapitreRecette.Text = "LOYERS ET CHARGES"
+                                                                          C.BoutonEnregistrer.PerformClick()
+                                                                      End Sub))
         Assert.Empty(Messages)
         Assert.Equal("VENTE PRODUITS", Article)
         Assert.Equal(2L, Sql("SELECT COUNT(*) FROM Chapitres_Recettes"))
@@ -259,12 +239,13 @@ Public Class RecettesTests
                      F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
                      F.BoutonAjouterTitredePerceptionEmis.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
-                                                                            Remplir(T, 0, "VENTE", "1", Jour(91), "100")
-                                                                            T.BoutonEnregistrer.PerformClick()
-                                                                            T.ZoneTexteDateTitre.Text = Jour(-91)
-                                                                            T.BoutonEnregistrer.PerformClick()
-                                                                        End Sub))
+                 Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
+                                                                              Remplir(T, 0, "VENTE", "1", Jour(91), "100")
+                                                                              T.BoutonEnregistrer.PerformClick()
+                                                                              T.ZoneTexteDateTitre.Text = Jour(-91)
+                                                                              T.BoutonEnregistrer.PerformClick()
+                                                                              T.BoutonAnnuler.PerformClick()
+                                                                          End Sub))
         Assert.Equal({"taper la date du titreDate maximal", "taper la date du titreDate minimal"}, Messages)
         Assert.Equal(0L, Sql("SELECT COUNT(*) FROM Titres_Perceptions_Emis"))
     End Sub
@@ -282,13 +263,14 @@ Public Class RecettesTests
                      F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
                      F.BoutonAjouterRecouvrement.PerformClick()
                  End Sub,
-                 Poster(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
-                                                                     R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
-                                                                     R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
-                                                                     R.ZoneTexteDateRecouvrement.Text = Jour(0)
-                                                                     R.ZoneTexteMontant.Text = "301"
-                                                                     R.BoutonEnregistrer.PerformClick()
-                                                                 End Sub))
+                 Repondre(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
+                                                                       R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
+                                                                       R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
+                                                                       R.ZoneTexteDateRecouvrement.Text = Jour(0)
+                                                                       R.ZoneTexteMontant.Text = "301"
+                                                                       R.BoutonEnregistrer.PerformClick()
+                                                                       R.BoutonAnnuler.PerformClick()
+                                                                   End Sub))
         Assert.Equal({"Taper le montant recouvrer"}, Messages)
         Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Recouvrements"))
     End Sub
