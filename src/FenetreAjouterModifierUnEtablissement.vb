@@ -365,7 +365,11 @@ Public Class FenetreAjouterModifierUnEtablissement
     Protected Overrides Sub OnEnabledChanged(ByVal e As System.EventArgs)
         MyBase.OnEnabledChanged(e)
         ' Posted twice: the first post still runs inside the loop of the dialog that is closing.
-        If Enabled And Visible Then BeginInvoke(New Action(Sub() BeginInvoke(New Action(Sub() If Enabled Then OnActivated(EventArgs.Empty))))))
+        If Enabled And Visible Then
+            BeginInvoke(New Action(Sub() BeginInvoke(New Action(Sub()
+                                                                    If Enabled Then OnActivated(EventArgs.Empty)
+                                                                End Sub))))
+        End If
     End Sub
 
 End Class
