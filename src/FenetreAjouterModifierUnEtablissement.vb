@@ -357,19 +357,10 @@ Public Class FenetreAjouterModifierUnEtablissement
         Filtere_TABLEAU_Ministers_Sur_Liste_Zone_Texte(ListeZoneTexteID_Ministers, ListeZoneTexteMinisters, Comande_SQL)
     End Sub
 
-    ''' <summary>
-    ''' Under Mono a window that a modal dialog disables is not activated again when the dialog
-    ''' closes, as it is under Windows: Activated is raised once it is enabled again, so that the
-    ''' lists are reloaded.
-    ''' </summary>
+    ' Activated reloads the lists: it is raised again when a dialog opened from here closes.
     Protected Overrides Sub OnEnabledChanged(ByVal e As System.EventArgs)
         MyBase.OnEnabledChanged(e)
-        ' Posted twice: the first post still runs inside the loop of the dialog that is closing.
-        If Enabled And Visible Then
-            BeginInvoke(New Action(Sub() BeginInvoke(New Action(Sub()
-                                                                    If Enabled Then OnActivated(EventArgs.Empty)
-                                                                End Sub))))
-        End If
+        If Enabled And Visible Then Reactiver_Apres_Le_Dialogue(Me, Sub() OnActivated(EventArgs.Empty))
     End Sub
 
 End Class

@@ -34,12 +34,8 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
 
     End Sub
 
-    ''' <summary>
-    ''' Under Mono a window that a modal dialog disables is never deactivated, so it is not
-    ''' activated again when the dialog closes as it is under Windows. Once this window has been
-    ''' activated, each time it is enabled again Activated is raised after the dialog's loop ends,
-    ''' so that the lists are reloaded.
-    ''' </summary>
+    ' Activated reloads the lists: once this window has been activated, it is raised again when a
+    ' dialog opened from here closes.
     Private DejaActivee As Boolean
 
     Protected Overrides Sub OnActivated(ByVal e As System.EventArgs)
@@ -49,11 +45,6 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
 
     Protected Overrides Sub OnEnabledChanged(ByVal e As System.EventArgs)
         MyBase.OnEnabledChanged(e)
-        ' Posted twice: the first post still runs inside the loop of the dialog that is closing.
-        If Enabled And DejaActivee Then
-            BeginInvoke(New Action(Sub() BeginInvoke(New Action(Sub()
-                                                                    If Enabled Then OnActivated(EventArgs.Empty)
-                                                                End Sub))))
-        End If
+        If Enabled And DejaActivee Then Reactiver_Apres_Le_Dialogue(Me, Sub() OnActivated(EventArgs.Empty))
     End Sub
 End Class

@@ -330,6 +330,17 @@ Module Modules_Substanse_Commune
         Public Juste As Boolean
         Public Message As String
     End Structure
+    ''' <summary>
+    ''' Under Mono a window that a modal dialog disables is never deactivated, so it is not
+    ''' activated again when the dialog closes, as it is under Windows. The windows that reload their
+    ''' lists on Activated call this once they are enabled again: Activer then runs after the
+    ''' dialog's loop has ended (posted twice: the first post still runs inside that loop).
+    ''' </summary>
+    Public Sub Reactiver_Apres_Le_Dialogue(ByVal Fenetre As Form, ByVal Activer As Action)
+        Fenetre.BeginInvoke(New Action(Sub() Fenetre.BeginInvoke(New Action(Sub()
+                                                                                  If Fenetre.Enabled Then Activer()
+                                                                              End Sub))))
+    End Sub
     Structure ControleDate
         Public Juste As Boolean
         Public Message As String
