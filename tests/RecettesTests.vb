@@ -18,6 +18,26 @@ Public Class RecettesTests
         Return Date.Today.AddDays(Decalage).ToString("dd/MM/yyyy")
     End Function
 
+    ' A title of 1000 dated today, with a collection of 400 and a cancellation of 300.
+    Private Shared Sub UnTitreRecouvreEtAnnule()
+        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
+        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Aujourdhui)
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Aujourdhui)
+        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 1, @p0, 300)", Aujourdhui)
+    End Sub
+
+    ' The main window opened on the given tab, the given title row clicked (none when 0), then the
+    ' button clicked; the dialogs that open take the answers.
+    Private Shared Sub Cliquer_Sur(Onglet As Func(Of FenetreGestionBudgetEtablissementsPublics, TabPage), Ligne As Integer, Bouton As Func(Of FenetreGestionBudgetEtablissementsPublics, Button), ParamArray Reponses() As Action(Of Form))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = Onglet(F)
+                     If Ligne > 0 Then Cliquer(F.GridTitresPerceptionsEmis, Ligne)
+                     Bouton(F).PerformClick()
+                 End Sub, Reponses)
+    End Sub
+
     Private Shared Sub Remplir(F As FenetreAjouterModifierUnTitrePerceptionEmis, Chapitre As Integer, Titre As String, Numero As String, DateTitre As String, Montant As String)
         F.ListeZoneTexteChapitresRecettes.SelectedIndex = Chapitre
         F.ZoneTexteTitrePerceptionEmis.Text = Titre
@@ -28,12 +48,7 @@ Public Class RecettesTests
 
     <Fact>
     Public Sub Ajouter_un_titre_le_montre_avec_son_reste()
-        OuvrirPrincipale("00001", "00001", "2019")
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
-                 End Sub,
+        Cliquer_Sur(Function(F) F.PageTitresPercetionsEmis, 0, Function(F) F.BoutonAjouterTitredePerceptionEmis,
                  Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
                                                                               Remplir(T, 1, "LOYER MARS", "12", Jour(0), "1500")
                                                                               T.BoutonEnregistrer.PerformClick()
@@ -53,14 +68,8 @@ Public Class RecettesTests
     <Fact>
     Public Sub Modifier_un_titre_garde_son_chapitre()
         Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000), ('00002', '00001', '00001', 2, @p0, 'VENTE', 500)", Date.Today.ToString("yyyy-MM-dd"))
-        OuvrirPrincipale("00001", "00001", "2019")
         Dim Chapitre As String = Nothing
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     Cliquer(F.GridTitresPerceptionsEmis, 1)
-                     F.BoutonModifierTitrePercetionEmis.PerformClick()
-                 End Sub,
+        Cliquer_Sur(Function(F) F.PageTitresPercetionsEmis, 1, Function(F) F.BoutonModifierTitrePercetionEmis,
                  Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
                                                                               Chapitre = T.ListeZoneTexteChapitresRecettes.Text
                                                                               T.ZoneTexteMontant.Text = "1200"
@@ -97,12 +106,7 @@ Public Class RecettesTests
     <Fact>
     Public Sub Ajouter_un_recouvrement_diminue_le_reste_du_titre()
         Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Date.Today.ToString("yyyy-MM-dd"))
-        OuvrirPrincipale("00001", "00001", "2019")
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
-                     F.BoutonAjouterRecouvrement.PerformClick()
-                 End Sub,
+        Cliquer_Sur(Function(F) F.PageRecouvrements, 0, Function(F) F.BoutonAjouterRecouvrement,
                  Repondre(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
                                                                        R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
                                                                        R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
@@ -148,18 +152,9 @@ Public Class RecettesTests
     ' and an off-budget revenue.
     <Fact>
     Public Sub Annuler_au_dela_du_reste_passe_l_exces_hors_budget()
-        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
-        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Aujourdhui)
-        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Aujourdhui)
-        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 1, @p0, 300)", Aujourdhui)
-        OuvrirPrincipale("00001", "00001", "2019")
+        UnTitreRecouvreEtAnnule()
         Dim Reste As String = Nothing
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     Cliquer(F.GridTitresPerceptionsEmis, 1)
-                     F.BoutonTitreAnnulation.PerformClick()
-                 End Sub,
+        Cliquer_Sur(Function(F) F.PageTitresPercetionsEmis, 1, Function(F) F.BoutonTitreAnnulation,
                  Repondre(Of FenetreAjouterModifierUnTitreAnnulation)(Sub(A)
                                                                           Reste = A.EtiquetteMontantReste.Text
                                                                           A.ZoneTexteNumero.Text = "2"
@@ -179,13 +174,8 @@ Public Class RecettesTests
     <Fact>
     Public Sub Nouveau_chapitre_recette_avec_l_article_choisi()
         Sql("INSERT INTO Articles_Budgetaires VALUES ('00001', '00001', '00001', '00001', 'Speciale', '7011', 'VENTE PRODUITS'), ('00002', '00001', '00001', '00001', 'Normal', '6011', 'ACHATS'), ('00003', '00002', '00002', '00002', 'Speciale', '7012', 'AUTRE MINISTERE')")
-        OuvrirPrincipale("00001", "00001", "2019")
         Dim Articles As String = Nothing
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
-                 End Sub,
+        Cliquer_Sur(Function(F) F.PageTitresPercetionsEmis, 0, Function(F) F.BoutonAjouterTitredePerceptionEmis,
                  Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
                                                                               T.Button1.PerformClick()
                                                                               T.BoutonAnnuler.PerformClick()
@@ -208,13 +198,8 @@ Public Class RecettesTests
     Public Sub Modifier_le_chapitre_recette_choisi_garde_son_article()
         Sql("INSERT INTO Articles_Budgetaires VALUES ('00001', '00001', '00001', '00001', 'Speciale', '7011', 'VENTE PRODUITS')")
         Sql("UPDATE Chapitres_Recettes SET ID_ArticleBudgetaire = '00001' WHERE Identification = '00002'")
-        OuvrirPrincipale("00001", "00001", "2019")
         Dim Article As String = Nothing
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
-                 End Sub,
+        Cliquer_Sur(Function(F) F.PageTitresPercetionsEmis, 0, Function(F) F.BoutonAjouterTitredePerceptionEmis,
                  Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
                                                                               T.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
                                                                               T.Button2.PerformClick()
@@ -233,12 +218,7 @@ Public Class RecettesTests
 
     <Fact>
     Public Sub Une_date_de_titre_a_plus_de_90_jours_est_refusee()
-        OuvrirPrincipale("00001", "00001", "2019")
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     F.BoutonAjouterTitredePerceptionEmis.PerformClick()
-                 End Sub,
+        Cliquer_Sur(Function(F) F.PageTitresPercetionsEmis, 0, Function(F) F.BoutonAjouterTitredePerceptionEmis,
                  Repondre(Of FenetreAjouterModifierUnTitrePerceptionEmis)(Sub(T)
                                                                               Remplir(T, 0, "VENTE", "1", Jour(91), "100")
                                                                               T.BoutonEnregistrer.PerformClick()
@@ -253,16 +233,8 @@ Public Class RecettesTests
     ' What remains of a title takes off its collections and its cancellations.
     <Fact>
     Public Sub Un_recouvrement_au_dela_du_reste_est_refuse()
-        Dim Aujourdhui = Date.Today.ToString("yyyy-MM-dd")
-        Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Aujourdhui)
-        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Aujourdhui)
-        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00001', 1, @p0, 300)", Aujourdhui)
-        OuvrirPrincipale("00001", "00001", "2019")
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageRecouvrements
-                     F.BoutonAjouterRecouvrement.PerformClick()
-                 End Sub,
+        UnTitreRecouvreEtAnnule()
+        Cliquer_Sur(Function(F) F.PageRecouvrements, 0, Function(F) F.BoutonAjouterRecouvrement,
                  Repondre(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
                                                                        R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
                                                                        R.ListeZoneTexteTitresPerceptionsEmis.SelectedIndex = 0
