@@ -24,10 +24,10 @@ Public Class CadreTests
         End Get
     End Property
 
-    ' Pumps the UI thread until the condition holds (the window manager's activation arrives late).
-    Private Sub Attendre(Condition As Func(Of Boolean), Optional Secondes As Integer = 5)
+    ' Pumps the UI thread for the given time (the window manager's activation arrives late).
+    Private Sub Attendre(Secondes As Integer)
         Dim Fin As Date = Date.Now.AddSeconds(Secondes)
-        While Not Condition() AndAlso Date.Now < Fin
+        While Date.Now < Fin
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
@@ -172,7 +172,7 @@ Public Class CadreTests
         End If
         ImprimerLesMessagesALaSortie()
         OuvrirPrincipale("00001", "00001", "2020")
-        Executer(Sub() Attendre(Function() False, 10))
+        Executer(Sub() Attendre(10))
         Console.WriteLine(FinAtteinte)
     End Sub
 
