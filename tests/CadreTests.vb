@@ -166,7 +166,10 @@ Public Class CadreTests
     Public Sub Une_annee_apres_2019_finit_le_programme_par_la_periode_d_essai()
         If Environment.GetEnvironmentVariable(Enfant) Is Nothing Then
             Dim Sortie As String = LancerEnfant(NameOf(Une_annee_apres_2019_finit_le_programme_par_la_periode_d_essai))
-            Assert.Contains("Messages a la sortie : Fin periode d'essai" & vbLf, Sortie)
+            ' How often the harness caught the message before the process was gone depends on
+            ' timing: every message caught is the trial check's.
+            Dim Ligne As String = Sortie.Split({vbLf}, StringSplitOptions.None).First(Function(x) x.StartsWith("Messages a la sortie : "))
+            Assert.All(Ligne.Substring(23).TrimEnd().Split({" | "}, StringSplitOptions.None), Sub(x) Assert.Equal("Fin periode d'essai", x))
             Assert.DoesNotContain(FinAtteinte, Sortie)
             Return
         End If
