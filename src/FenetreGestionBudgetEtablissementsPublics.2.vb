@@ -190,6 +190,20 @@ Partial Public Class FenetreGestionBudgetEtablissementsPublics
     End Sub
 
     Private Sub BoutonModifierRecouvrement_Click(sender As Object, e As EventArgs) Handles BoutonModifierRecouvrementTitreAnnulation.Click
+        ' Column 2 tells a cancellation title's row from a collection's.
+        If GridRecouvrementsTitrePerceptionEmis.TextMatrix(GridRecouvrementsTitrePerceptionEmis.Row, 2) = "TITRE D'ANNULATION" Then
+            'Modifier un titre d'annulation
+            FenetreAjouterModifierUnTitreAnnulation.EtiquetteFenetre.Text = "Modifier un titre de reduction (annulation)"
+            FenetreAjouterModifierUnTitreAnnulation.EtiquetteID_TitrePerceptionEmi.Text = "....."
+            If Charger_Un_Titre_Annulation_A_Modifier(GridRecouvrementsTitrePerceptionEmis.TextMatrix(GridRecouvrementsTitrePerceptionEmis.Row, 0), FenetreAjouterModifierUnTitreAnnulation) Then
+                Selection_Un_Titre_Perception_Emis_Mixte(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0), FenetreAjouterModifierUnTitreAnnulation)
+                FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantRecouvrer.Text = Recouvrement_Un_Titre_de_Perception_Emis(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0))
+                ' The cancellation being changed is added back, so that it does not count against itself.
+                FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantReste.Text = FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontant.Text - FenetreAjouterModifierUnTitreAnnulation.EtiquetteMontantRecouvrer.Text - Reduction_Titre_Perception_Emis(GridTitresPerceptionsEmis.TextMatrix(GridTitresPerceptionsEmis.Row, 0)) + FenetreAjouterModifierUnTitreAnnulation.ZoneTexteMontant.Text
+                FenetreAjouterModifierUnTitreAnnulation.ShowDialog()
+            End If
+            Exit Sub
+        End If
         'Modifier un recouvrement
         FenetreAjouterModifierUnRecouvrement.EtiquetteFenetre.Text = "Modifier un recouvrement"
         If Charger_Un_Recouvrement_A_Modifier(GridRecouvrementsTitrePerceptionEmis.TextMatrix(GridRecouvrementsTitrePerceptionEmis.Row, 0), FenetreAjouterModifierUnRecouvrement) Then

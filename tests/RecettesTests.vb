@@ -38,6 +38,19 @@ Public Class RecettesTests
                  End Sub, Reponses)
     End Sub
 
+    ' The main window on the titles tab, the first title clicked, then the given row of its
+    ' collections and cancellations clicked and "Modifer" pressed.
+    Private Shared Sub Modifier_Sous_Le_Titre(Ligne As Integer, Reponse As Action(Of Form))
+        OuvrirPrincipale("00001", "00001", "2019")
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     Cliquer(F.GridRecouvrementsTitrePerceptionEmis, Ligne)
+                     F.BoutonModifierRecouvrementTitreAnnulation.PerformClick()
+                 End Sub, Reponse)
+    End Sub
+
     Private Shared Sub Remplir(F As FenetreAjouterModifierUnTitrePerceptionEmis, Chapitre As Integer, Titre As String, Numero As String, DateTitre As String, Montant As String)
         F.ListeZoneTexteChapitresRecettes.SelectedIndex = Chapitre
         F.ZoneTexteTitrePerceptionEmis.Text = Titre
@@ -127,14 +140,7 @@ Public Class RecettesTests
     Public Sub Modifier_un_recouvrement_du_titre_selectionne()
         Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00002', 1, @p0, 'LOYER', 1000)", Date.Today.ToString("yyyy-MM-dd"))
         Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00001', @p0, 400)", Date.Today.ToString("yyyy-MM-dd"))
-        OuvrirPrincipale("00001", "00001", "2019")
-        Executer(Sub()
-                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
-                     F.CahierGestionEtablissement.SelectedTab = F.PageTitresPercetionsEmis
-                     Cliquer(F.GridTitresPerceptionsEmis, 1)
-                     Cliquer(F.GridRecouvrementsTitrePerceptionEmis, 1)
-                     F.BoutonModifierRecouvrementTitreAnnulation.PerformClick()
-                 End Sub,
+        Modifier_Sous_Le_Titre(1,
                  Repondre(Of FenetreAjouterModifierUnRecouvrement)(Sub(R)
                                                                        Assert.Equal("400", R.ZoneTexteMontant.Text)
                                                                        R.ListeZoneTexteChapitresRecettes.SelectedIndex = 1
@@ -146,6 +152,30 @@ Public Class RecettesTests
         Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Recouvrements"))
         Assert.Equal(700.0, Sql("SELECT Montant FROM Recouvrements WHERE Identification = '00001'"))
         Assert.Equal(Chaine_Montant(300), Lire(Function() Fenetres.FenetreGestionBudgetEtablissementsPublics.GridTitresPerceptionsEmis.TextMatrix(1, 8)))
+    End Sub
+
+    <Fact>
+    Public Sub Modifier_le_titre_d_annulation_choisi_sous_le_titre()
+        UnTitreRecouvreEtAnnule()
+        Dim Reste As String = Nothing, Lignes As String() = Nothing
+        Modifier_Sous_Le_Titre(2,
+                 Repondre(Of FenetreAjouterModifierUnTitreAnnulation)(Sub(A)
+                                                                          Reste = A.EtiquetteMontantReste.Text
+                                                                          A.ZoneTexteMontant.Text = "500"
+                                                                          A.BoutonEnregistrer.PerformClick()
+                                                                      End Sub))
+        Assert.Empty(Messages)
+        Assert.Equal("600", Reste)
+        Assert.Equal(500.0, Sql("SELECT Montant FROM Titres_Annulations WHERE Identification = '00001' AND ID_TitrePerceptionEmis = '00001' AND Numero = 1"))
+        Assert.Equal(400.0, Sql("SELECT SUM(Montant) FROM Recouvrements"))
+        Executer(Sub()
+                     Dim F = Fenetres.FenetreGestionBudgetEtablissementsPublics
+                     Dim G = F.GridRecouvrementsTitrePerceptionEmis
+                     Assert.Equal(Chaine_Montant(100), F.GridTitresPerceptionsEmis.TextMatrix(1, 8))
+                     Cliquer(F.GridTitresPerceptionsEmis, 1)
+                     Lignes = {G.TextMatrix(1, 2), G.TextMatrix(1, 5), G.TextMatrix(2, 2), G.TextMatrix(2, 5)}
+                 End Sub)
+        Assert.Equal({"RECOUVREMENT", Chaine_Montant(400), "TITRE D'ANNULATION", Chaine_Montant(500)}, Lignes)
     End Sub
 
     ' A second cancellation that goes past what remains: the excess becomes a negative collection
