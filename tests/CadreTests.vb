@@ -168,8 +168,9 @@ Public Class CadreTests
             Dim Sortie As String = LancerEnfant(NameOf(Une_annee_apres_2019_finit_le_programme_par_la_periode_d_essai))
             ' How often the harness caught the message before the process was gone depends on
             ' timing: every message caught is the trial check's.
-            Dim Ligne As String = Sortie.Split({vbLf}, StringSplitOptions.None).First(Function(x) x.StartsWith("Messages a la sortie : "))
-            Assert.All(Ligne.Substring(23).TrimEnd().Split({" | "}, StringSplitOptions.None), Sub(x) Assert.Equal("Fin periode d'essai", x))
+            Const Debut As String = "Messages a la sortie : "
+            Dim Ligne As String = Sortie.Split({vbLf}, StringSplitOptions.None).First(Function(x) x.StartsWith(Debut))
+            Assert.All(Ligne.Substring(Debut.Length).TrimEnd().Split({" | "}, StringSplitOptions.None), Sub(x) Assert.Equal("Fin periode d'essai", x))
             Assert.DoesNotContain(FinAtteinte, Sortie)
             Return
         End If
