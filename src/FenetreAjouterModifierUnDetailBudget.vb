@@ -442,6 +442,9 @@ Public Class FenetreAjouterModifierUnDetailBudget
             Else
 
                 Ajouter_Un_Detail_Budget(DetailBudget)
+                EtiquetteAncienMontant.Text = Montant_Details_Dugetaire_D_Un_Article(EtiquetteID_Etablissement.Text, _
+                                                                                     EtiquetteAnneGestion.Text, _
+                                                                                     EtiquetteID_Article.Text)
                 ' This runs only when adding. The remainder goes down and the allocated total goes
                 ' up by the same change. For example, remainder 10000, allocated 5000 and change
                 ' 500 give 9500 and 5500. The labels are converted from text, so they must hold

@@ -143,10 +143,14 @@ Public Class BudgetsTests
                           F.ListeZoneTexteArticles.SelectedIndex = 0
                           F.ZoneTexteMontant.Text = "1800"
                           F.BoutonEnregistrer.PerformClick()
+                          F.ZoneTexteMontant.Text = "2000"
+                          F.BoutonEnregistrer.PerformClick()
                       End Sub)
         Assert.Equal({Chaine_Montant(3500), Chaine_Montant(1500)}, Labels)
         Assert.Equal({"FOURNITURES", Chaine_Montant(1500)}, Grille)
         Assert.Equal(300.0, CDbl(Sql("SELECT Montant FROM Details_Budgets WHERE Identification = '00002'")))
+        ' Saved again without picking the article anew, the change is counted from the 1800 just saved.
+        Assert.Equal(200.0, CDbl(Sql("SELECT Montant FROM Details_Budgets WHERE Identification = '00003'")))
     End Sub
 
     ' Details need a budget: with none the user is told to select one. Once a budget is added,
