@@ -153,11 +153,11 @@ Public Class FenetreAjouterModifierUnDetailMondatBudgetaire
         ResultatControle = InStr(EtiquetteFenetre.Text, "Modifier")
         Dim CouleurFond As Color
         If ResultatControle > 0 Then
-            EtiquetteMontantBudgetArticle.BackColor = Color.Yellow
+            CType(sender, Control).BackColor = Color.Yellow
             EtiquetteExplication.BackColor = Color.Yellow
             EtiquetteFenetre.BackColor = Color.Yellow
         Else
-            EtiquetteMontantBudgetArticle.BackColor = Color.GreenYellow
+            CType(sender, Control).BackColor = Color.GreenYellow
             EtiquetteExplication.BackColor = Color.GreenYellow
             EtiquetteFenetre.BackColor = Color.GreenYellow
         End If
@@ -184,11 +184,11 @@ Public Class FenetreAjouterModifierUnDetailMondatBudgetaire
         ResultatControle = InStr(EtiquetteFenetre.Text, "Modifier")
         Dim CouleurFond As Color
         If ResultatControle > 0 Then
-            EtiquetteID_Etablissement.BackColor = Color.Yellow
+            CType(sender, Control).BackColor = Color.Yellow
             EtiquetteExplication.BackColor = Color.Yellow
             EtiquetteFenetre.BackColor = Color.Yellow
         Else
-            EtiquetteID_Etablissement.BackColor = Color.GreenYellow
+            CType(sender, Control).BackColor = Color.GreenYellow
             EtiquetteExplication.BackColor = Color.GreenYellow
             EtiquetteFenetre.BackColor = Color.GreenYellow
         End If
