@@ -103,7 +103,7 @@ Public Class FenetreAjouterModifierUnMandatBudgetaire
     End Sub
 
     ''' <summary>
-    ''' This also handles the minister label, but it always colours the establishment label.
+    ''' This also handles the minister label, and it colours both the establishment and minister labels.
     ''' </summary>
     Private Sub EtiquetteID_Etablissement_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EtiquetteID_Etablissement.TextChanged, EtiquetteID_Minister.TextChanged
 
@@ -112,10 +112,12 @@ Public Class FenetreAjouterModifierUnMandatBudgetaire
 
         If Result_Find > 0 Then
             Me.EtiquetteID_Etablissement.BackColor = Color.Yellow
+            Me.EtiquetteID_Minister.BackColor = Color.Yellow
             Me.EtiquetteExplication.BackColor = Color.Yellow
             Me.EtiquetteFenetre.BackColor = Color.Yellow
         Else
             Me.EtiquetteID_Etablissement.BackColor = Color.GreenYellow
+            Me.EtiquetteID_Minister.BackColor = Color.GreenYellow
             Me.EtiquetteExplication.BackColor = Color.GreenYellow
             Me.EtiquetteFenetre.BackColor = Color.GreenYellow
         End If

@@ -98,17 +98,19 @@ Public Class FenetreAjouterModifierUnMondatBudgetaire
     End Sub
 
     ''' <summary>
-    ''' This also handles ID_Minister changes, but it only recolours the ID_Etablissement label.
+    ''' This also handles ID_Minister changes, and it recolours both the ID_Etablissement and ID_Minister labels.
     ''' </summary>
     Private Sub EtiquetteID_Etablissement_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EtiquetteID_Etablissement.TextChanged, EtiquetteID_Minister.TextChanged
         Dim n As Integer
         n = InStr(EtiquetteFenetre.Text, "Modifier")
         If n > 0 Then
             EtiquetteID_Etablissement.BackColor = Color.Yellow
+            EtiquetteID_Minister.BackColor = Color.Yellow
             EtiquetteExplication.BackColor = Color.Yellow
             EtiquetteFenetre.BackColor = Color.Yellow
         Else
             EtiquetteID_Etablissement.BackColor = Color.GreenYellow
+            EtiquetteID_Minister.BackColor = Color.GreenYellow
             EtiquetteExplication.BackColor = Color.GreenYellow
             EtiquetteFenetre.BackColor = Color.GreenYellow
         End If
