@@ -406,18 +406,18 @@ Public Class FenetreAjouterModifierUnTitrePerceptionEmis
 
 
     ''' <summary>
-    ''' This handler serves two labels but always recolours EtiquetteCodification, even when it is
-    ''' EtiquetteID_ArticleBudgetaire that changed.
+    ''' This handler serves two labels and recolours whichever of EtiquetteCodification or
+    ''' EtiquetteID_ArticleBudgetaire changed.
     ''' </summary>
     Private Sub EtiquetteCodificationChapitreRecette_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EtiquetteCodification.TextChanged, EtiquetteID_ArticleBudgetaire.TextChanged
 
         Dim Position As Integer = InStr(EtiquetteFenetre.Text, "Modifier")
         If Position > 0 Then
-            EtiquetteCodification.BackColor = Color.Yellow
+            DirectCast(sender, Control).BackColor = Color.Yellow
             EtiquetteExplication.BackColor = Color.Yellow
             EtiquetteFenetre.BackColor = Color.Yellow
         Else
-            EtiquetteCodification.BackColor = Color.GreenYellow
+            DirectCast(sender, Control).BackColor = Color.GreenYellow
             EtiquetteExplication.BackColor = Color.GreenYellow
             EtiquetteFenetre.BackColor = Color.GreenYellow
         End If
