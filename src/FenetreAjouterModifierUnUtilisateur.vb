@@ -125,7 +125,7 @@ Public Class FenetreAjouterModifierUnUtilisateur
         Dim TblUtilisateur As Operations_Sur_Tableau_Utilisateurs.Utilisateur
 
         ' test du champe comfirmation le mot de passe
-        Select Case Texte_Texte(ZoneTexteComfirmerMotdePasse.Text(), 50)
+        Select Case Texte_Texte(ZoneTexteComfirmerMotdePasse.Text(), 50) And (ZoneTexteComfirmerMotdePasse.Text() = ZoneTexteMotdePasse.Text())
             Case False
                 champ_valide_comfimation_motdepasse_utilisateur = False
                 message_resultat = champ_comfimation_motdepasse_utilisateur
