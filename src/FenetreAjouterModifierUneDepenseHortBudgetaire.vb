@@ -96,7 +96,7 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
     End Sub
     '***************************************************** SOUS PROGRAMME: To moove by press Down Up Left Rigth or End  *******************************************************
     Private Sub ZoneTexteDateSizer_KeyDown(sender As Object, e As KeyEventArgs) Handles ZoneTexteDateSizer.KeyDown
-        Call Deplacer_Curseur(ListeZoneTexteID_Rubriques, ZoneTexteMontantDepense, e.KeyCode)
+        Call Deplacer_Curseur(ListeZoneTexteRecettes, ZoneTexteMontantDepense, e.KeyCode)
     End Sub
     '****************************************************** SOUS PROGRAMME: To accept only the date characters *********************************************
     Private Sub ZoneTexteDateSizer_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ZoneTexteDateSizer.KeyPress
