@@ -104,9 +104,9 @@ Public Class FenetreAjouterModifierUneOperationsurCompteaCredite
         Affichage_Sons_Curseur(Me.ZoneTexteMontant, Me.EtiquetteZoneTexteMontant, Me.EtiquetteExplication)
     End Sub
     Private Sub ZoneTexteMontant_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ZoneTexteMontant.KeyDown
-        ' The amount box steps back to the identifier list and forward to the save button. The
+        ' The amount box steps back to the account list and forward to the save button. The
         ' save button steps back to the amount box in its own key handler.
-        Deplacer_Curseur(Me.ListeZoneTexteID_ComptesaCredites, Me.BoutonEnregistrer, e.KeyCode)
+        Deplacer_Curseur(Me.ListeZoneTexteComptesaCredites, Me.BoutonEnregistrer, e.KeyCode)
     End Sub
     ''' <summary>
     ''' Backspace passes untouched, and every other typed key is replaced by what Caractaire_Chifre
@@ -706,7 +706,7 @@ Public Class FenetreAjouterModifierUneOperationsurCompteaCredite
                         Me.ZoneTexteMontant.Focus()
 
                     Case Message_Alerte_ID_Compte_A_Credite
-                        Me.ListeZoneTexteID_ComptesaCredites.Focus()
+                        Me.ListeZoneTexteComptesaCredites.Focus()
 
                     Case Message_Alerte_Compte_A_Credite
                         Me.ListeZoneTexteComptesaCredites.Focus()
