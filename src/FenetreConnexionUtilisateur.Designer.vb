@@ -177,7 +177,7 @@ Partial Class FenetreConnexionUtilisateur
         Me.ZoneTexteMotdePasse.PasswordChar = Global.Microsoft.VisualBasic.ChrW(46)
         Me.ZoneTexteMotdePasse.Size = New System.Drawing.Size(416, 31)
         Me.ZoneTexteMotdePasse.TabIndex = 8
-        Me.ZoneTexteMotdePasse.Text = "Admin"
+        Me.ZoneTexteMotdePasse.Text = ""
         Me.ZoneTexteMotdePasse.UseSystemPasswordChar = True
         '
         'FenetreConnexionUtilisateur

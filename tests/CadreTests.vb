@@ -272,6 +272,7 @@ Public Class CadreTests
         Executer(Sub() Principale.Button1.PerformClick(),
                  Repondre(Of FenetreConnexionUtilisateur)(Sub(F)
                                                               Titre = F.EtiquetteFenetre.Text
+                                                              F.ZoneTexteMotdePasse.Text = "Admin"
                                                               F.BoutonEnregistrer.PerformClick()
                                                           End Sub))
         Assert.Empty(Messages)

@@ -15,6 +15,7 @@ Public Class DemarrageTests
         Executer(Sub() Gestion_Budget_Etablissement_Public.My.MyApplication.Main(New String() {}),
                  Repondre(Of FenetreConnexionUtilisateur)(Sub(F)
                                                               Titre = F.EtiquetteFenetre.Text
+                                                              F.ZoneTexteMotdePasse.Text = "Admin"
                                                               F.BoutonEnregistrer.PerformClick()
                                                           End Sub),
                  Repondre(Of FenetreSelectionnerUnEtablissement)(Sub(F)
