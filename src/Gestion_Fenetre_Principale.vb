@@ -15,12 +15,12 @@ Module Gestion_Fenetre_Principale
         Mondats_Gestion_Etablissement(ID_Etablissement, DateEtat)
         ' The carry-over is the collections carry-over minus the payment-order carry-over. For
         ' example, 1500 - 500 = 1000.
-        EtiquetteReliquat.Text = RecouvrementGestion.Reliquat - MondatGestion.Reliquat
-        EtiquetteRecette.Text = RecouvrementGestion.Gestion
-        EtiquetteDepenses.Text = MondatGestion.Gestion
+        EtiquetteReliquat.Text = Str(RecouvrementGestion.Reliquat - MondatGestion.Reliquat)
+        EtiquetteRecette.Text = Str(RecouvrementGestion.Gestion)
+        EtiquetteDepenses.Text = Str(MondatGestion.Gestion)
         ' The balance is worked out from the raw numbers still in the labels, so this line must
         ' stay before the Chaine_Montant formatting. For example, 1000 + 800 - 300 = 1500.
-        EtiquetteSolde.Text = Val(EtiquetteReliquat.Text) + Val(EtiquetteRecette.Text) - Val(EtiquetteDepenses.Text)
+        EtiquetteSolde.Text = Str(Val(EtiquetteReliquat.Text) + Val(EtiquetteRecette.Text) - Val(EtiquetteDepenses.Text))
 
         EtiquetteReliquat.Text = Chaine_Montant(EtiquetteReliquat.Text)
         EtiquetteRecette.Text = Chaine_Montant(EtiquetteRecette.Text)
@@ -31,11 +31,11 @@ Module Gestion_Fenetre_Principale
         Gestion_Recette_Hort_Budget(ID_Etablissement, DateEtat)
         Gestion_Depenses_Horts_Budgets(ID_Etablissement, DateEtat)
         ' Same order as the budgetary block: both off-budget calls run before any label is set.
-        EtiquetteReliquatOHB.Text = GestionRecettesHortsBudgets.Reliquat - GestionDepensesHortsBudgets.Reliquat
-        EtiquetteRecetteOHB.Text = GestionRecettesHortsBudgets.Gestion
-        EtiquetteDepensesOHB.Text = GestionDepensesHortsBudgets.Gestion
+        EtiquetteReliquatOHB.Text = Str(GestionRecettesHortsBudgets.Reliquat - GestionDepensesHortsBudgets.Reliquat)
+        EtiquetteRecetteOHB.Text = Str(GestionRecettesHortsBudgets.Gestion)
+        EtiquetteDepensesOHB.Text = Str(GestionDepensesHortsBudgets.Gestion)
         ' Must also come before the formatting lines below, because Val reads the label text back.
-        EtiquetteSoldeOHB.Text = Val(EtiquetteReliquatOHB.Text) + Val(EtiquetteRecetteOHB.Text) - Val(EtiquetteDepensesOHB.Text)
+        EtiquetteSoldeOHB.Text = Str(Val(EtiquetteReliquatOHB.Text) + Val(EtiquetteRecetteOHB.Text) - Val(EtiquetteDepensesOHB.Text))
 
         EtiquetteReliquatOHB.Text = Chaine_Montant(EtiquetteReliquatOHB.Text)
         EtiquetteRecetteOHB.Text = Chaine_Montant(EtiquetteRecetteOHB.Text)
@@ -98,7 +98,7 @@ Module Gestion_Fenetre_Principale
 
         Afficher_Tableau_Budgets_Filtrer(Requet, GridBudgets)
 
-        CahierGestionEtablissement.TabPages(1).Text = "Budget: " & Chaine_Montant(Budget_Etablissement(ID_Etablissement, AnneGestion).Depense)
+        CahierGestionEtablissement.TabPages(1).Text = "Budget: " & Chaine_Montant(Str(Budget_Etablissement(ID_Etablissement, AnneGestion).Depense))
     End Sub
 #End Region
 
@@ -122,7 +122,7 @@ Module Gestion_Fenetre_Principale
         Replace_Identificateur_Titre_Perception_Emis_Sur_Grid(GridRecouvrements, 2)
         ' Year collections plus old collections minus old payment orders. For example, 800 + 200 -
         ' 50 = 950.
-        CahierGestionEtablissement.TabPages(3).Text = "Recouvrement: " & Chaine_Montant(Recouvrement_Etablissement(ID_Etablissement, AnneGestion) + Ancien_Recouvrement_Etablissement(ID_Etablissement, AnneGestion) - Ancien_Mondats_Etablissement(ID_Etablissement, AnneGestion))
+        CahierGestionEtablissement.TabPages(3).Text = "Recouvrement: " & Chaine_Montant(Str(Recouvrement_Etablissement(ID_Etablissement, AnneGestion) + Ancien_Recouvrement_Etablissement(ID_Etablissement, AnneGestion) - Ancien_Mondats_Etablissement(ID_Etablissement, AnneGestion)))
     End Sub
 
 #End Region
@@ -134,7 +134,7 @@ Module Gestion_Fenetre_Principale
 
         Afficher_Tableau_Mondats_Budgetaires_Filtrer(Requet, Gridmondats)
 
-        CahierGestionEtablissement.TabPages(4).Text = "Mondats" & Chaine_Montant(Mondats_Etablissement(ID_Etablissement, AnneGestion))
+        CahierGestionEtablissement.TabPages(4).Text = "Mondats" & Chaine_Montant(Str(Mondats_Etablissement(ID_Etablissement, AnneGestion)))
     End Sub
 
 #End Region
@@ -153,7 +153,7 @@ Module Gestion_Fenetre_Principale
         ' Off-budget revenue total is revenue carry-over minus expense carry-over plus the year's
         ' revenue. For example, 300 - 100 + 500 = 700.
         Total = GestionRecettesHortsBudgets.Reliquat - GestionDepensesHortsBudgets.Reliquat + GestionRecettesHortsBudgets.Gestion
-        CahierGestionEtablissement.TabPages(6).Text = "Recettes OHB: " & Chaine_Montant(Total)
+        CahierGestionEtablissement.TabPages(6).Text = "Recettes OHB: " & Chaine_Montant(Str(Total))
     End Sub
 
 #End Region
@@ -167,7 +167,7 @@ Module Gestion_Fenetre_Principale
         ' without carry-over.
         Gestion_Depenses_Horts_Budgets(ID_Etablissement, DateGestion)
 
-        CahierGestionEtablissement.TabPages(7).Text = "Depenses OHB: " & Chaine_Montant(GestionDepensesHortsBudgets.Gestion)
+        CahierGestionEtablissement.TabPages(7).Text = "Depenses OHB: " & Chaine_Montant(Str(GestionDepensesHortsBudgets.Gestion))
     End Sub
 #End Region
 

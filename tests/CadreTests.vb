@@ -290,22 +290,22 @@ Public Class CadreTests
         Sql("INSERT INTO Details_Budgets VALUES ('00001', '00001', '00001', '00001', '00001', 3000, 'Depense', 2019, '00001')")
         Sql("INSERT INTO Titres_Perceptions_Emis VALUES ('00001', '00001', '00001', 1, '2019-01-10', 'Loyer', 2000), ('00002', '00001', '00001', 2, '2019-02-10', 'Vente', 800), ('00003', '00002', '00001', 1, '2019-01-10', 'Autre', 90)")
         Sql("INSERT INTO Recouvrements VALUES ('00001', '00001', '00001', '2019-03-01', 1000, 'Loyer'), ('00002', '00001', '00002', '2019-12-31', 500, 'Vente'), ('00003', '00001', '00001', '2018-05-01', 300, 'Loyer'), ('00004', '00002', '00003', '2019-03-01', 90, 'Autre')")
-        Sql("INSERT INTO Mondats_Budgetaires VALUES ('00001', '00001', '1', '2019-04-01', 700), ('00002', '00001', '2', '2018-02-01', 100), ('00003', '00002', '1', '2019-04-01', 55)")
+        Sql("INSERT INTO Mondats_Budgetaires VALUES ('00001', '00001', '1', '2019-04-01', 700.5), ('00002', '00001', '2', '2018-02-01', 100), ('00003', '00002', '1', '2019-04-01', 55)")
         Sql("INSERT INTO Recettes_Horts_Budgetaires VALUES ('00001', '00001', '00001', '2019', 'Dons', '2019-05-01', 400), ('00002', '00001', '00001', '2018', 'Dons', '2018-05-01', 250), ('00003', '00001', '00002', '2019', 'Dons', '2019-05-01', 33)")
         Sql("INSERT INTO Depenses_Horts_Budgetaires VALUES ('00001', '00001', '2019', '2019-06-01', 150, '00001', '00001'), ('00002', '00001', '2018', '2018-06-01', 50, '00001', '00002'), ('00003', '00002', '2019', '2019-06-01', 11, '00001', '00003')")
         OuvrirPrincipale("00001", "00001", "2019")
         Executer(Sub()
                      Dim P = Principale
                      Assert.Equal({2, 2, 3, 3, 2, 3, 3}, {P.GridBudgets.Rows, P.GridDetailsBudgets.Rows, P.GridTitresPerceptionsEmis.Rows, P.GridRecouvrements.Rows, P.GridMondats.Rows, P.GridRecettesHortBudgetaires.Rows, P.GridDepensesHortsBudgetaires.Rows})
-                     ' Budget: carry-over 300 - 100, collections 1000 + 500, orders 700.
-                     Assert.Equal({Chaine_Montant(200), Chaine_Montant(1500), Chaine_Montant(700), Chaine_Montant(1000)}, {P.EtiquetteReliquat.Text, P.EtiquetteRecette.Text, P.EtiquetteDepense.Text, P.EtiquetteSolde.Text})
+                     ' Budget: carry-over 300 - 100, collections 1000 + 500, orders 700.5, cents kept.
+                     Assert.Equal({Chaine_Montant(200), Chaine_Montant(1500), Chaine_Montant("700.5"), Chaine_Montant("999.5")}, {P.EtiquetteReliquat.Text, P.EtiquetteRecette.Text, P.EtiquetteDepense.Text, P.EtiquetteSolde.Text})
                      ' Off budget: carry-over 250 - 50, revenue 400, expenses 150.
                      Assert.Equal({Chaine_Montant(200), Chaine_Montant(400), Chaine_Montant(150), Chaine_Montant(450)}, {P.EtiquetteReliquatHortBudget.Text, P.EtiquetteRecetteHortBudget.Text, P.EtiquetteDepenseHortBudget.Text, P.EtiquetteSoldeHortBudget.Text})
                      Dim Pages = P.CahierGestionEtablissement.TabPages
                      Assert.Equal("Budget: " & Chaine_Montant(5000), Pages(1).Text)
                      Assert.Equal("Titres Perceptions Emis(2)", Pages(2).Text)
                      Assert.Equal("Recouvrement: " & Chaine_Montant(1500 + 300 - 100), Pages(3).Text)
-                     Assert.Equal("Mondats" & Chaine_Montant(700), Pages(4).Text)
+                     Assert.Equal("Mondats" & Chaine_Montant("700.5"), Pages(4).Text)
                      Assert.Equal("Recettes OHB: " & Chaine_Montant(250 - 50 + 400), Pages(6).Text)
                      Assert.Equal("Depenses OHB: " & Chaine_Montant(150), Pages(7).Text)
                  End Sub)
