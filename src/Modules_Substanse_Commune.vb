@@ -67,8 +67,8 @@ Module Modules_Substanse_Commune
     ''' </summary>
     Public Sub Redimontioner_Object_Fenetre(ByVal FenetreObject As Object, ByVal HauteurInial As Integer, ByVal LargeurInial As Integer, ByVal Hauteur As Integer, ByVal Largeur As Integer)
         On Error Resume Next
-        Dim H As Double = Hauteur - HauteurInial / 100
-        Dim L As Double = Largeur - LargeurInial / 100
+        Dim H As Double = (Hauteur - HauteurInial) / HauteurInial
+        Dim L As Double = (Largeur - LargeurInial) / LargeurInial
         Dim test As Boolean = False
         Dim i As Integer = 0
         Do Until test = True
@@ -78,8 +78,8 @@ Module Modules_Substanse_Commune
             FenetreObject.controls(i).Height = Int(Math.Abs(FenetreObject.controls(i).Height + FenetreObject.controls(i).Height * H))
             FenetreObject.controls(i).Top = Int(Math.Abs(FenetreObject.controls(i).Top + FenetreObject.controls(i).Top * H))
             i = i + 1
-            Select Case i + 1
-                Case Is = FenetreObject.Controls.Count
+            Select Case i
+                Case Is >= FenetreObject.Controls.Count
                     test = True
                 Case Else
                     test = False
