@@ -475,7 +475,7 @@ Module Operations_Sur_Tableau_Articles_Budgetaires
             FenetreSelectionner.EtiquetteArticle.Text = "."
             Selection_Un_Article_Budgetaire = False
         Else
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUnArticleBudgetaire.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_Article.Text = RecordsetUnArticleBudgetaire.Fields("Identification").Value
             FenetreSelectionner.EtiquetteID_Chapitre.Text = RecordsetUnArticleBudgetaire.Fields("ID_Chapitre").Value
             FenetreSelectionner.EtiquetteID_Minister.Text = RecordsetUnArticleBudgetaire.Fields("ID_Minister").Value
             FenetreSelectionner.EtiquetteID_Section.Text = RecordsetUnArticleBudgetaire.Fields("ID_Section").Value
