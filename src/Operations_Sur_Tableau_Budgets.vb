@@ -100,7 +100,7 @@ Module Operations_Sur_Tableau_Budgets
         Else
             Do While Not RecordsetUnBudget.EOF
                 i = i + 1
-                MicrosoftFlexGrid.Rows = i + 1
+                MicrosoftFlexGrid.Rows = 5
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnBudget.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUnBudget.Fields("ID_Etablissement").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUnBudget.Fields("AnneeGestion").Value
@@ -140,7 +140,7 @@ Module Operations_Sur_Tableau_Budgets
         Dim w As Integer
         Dim Sortie As Boolean
 
-        Do While Not Sortie
+        Do While Not Sortie AndAlso w < MicrosoftFlexGrid.Rows - 1
             w = w + 1
             Select Case Charger_Un_Budget(MicrosoftFlexGrid.TextMatrix(w, IndexColone))
                 Case (False)
@@ -195,7 +195,7 @@ Module Operations_Sur_Tableau_Budgets
             Do While Not RecordsetBudgetsFiltrer.EOF
                 y = y + 1
                 ListeZoneTexteID_Champs.Items.Add(RecordsetBudgetsFiltrer.Fields("Identification").Value)
-                ListeZoneTexteChamps.Items.Add(RecordsetBudgetsFiltrer.Fields("").Value)
+                ListeZoneTexteChamps.Items.Add(RecordsetBudgetsFiltrer.Fields("ID_Etablissement").Value)
                 RecordsetBudgetsFiltrer.MoveNext()
             Loop
         End If
@@ -219,6 +219,10 @@ Module Operations_Sur_Tableau_Budgets
             ' "00000" is the value shown when no budget matches, the same value the loading
             ' routines use.
             Fenetre.EtiquetteID_.Text = "00000"
+            Fenetre.EtiquetteID_Etablissement.Text = ""
+            Fenetre.EtiquetteAnneeGestion.Text = ""
+            Fenetre.EtiquetteMontantGlobalDepense.Text = ""
+            Fenetre.EtiquetteMontantGlobalRecette.Text = ""
         Else
             Charger_Un_Budget(BudgetCourt)
             Fenetre.EtiquetteID_.Text = BudgetCharger.Identification
@@ -415,7 +419,7 @@ Module Operations_Sur_Tableau_Budgets
         Dim requette As String
 
 
-        requette = "Select * From Budgets Where  Like '" & Replace(TexteaChercher, "'", "''") & "%'"
+        requette = "Select * From Budgets Where Identification Like '" & Replace(TexteaChercher, "'", "''") & "%'"
         Ouvrir_Tableau_Budgets_Filtrer(requette)
 
         If RecordsetBudgetsFiltrer.EOF Then
@@ -425,7 +429,7 @@ Module Operations_Sur_Tableau_Budgets
             Dim LongeurChaine As Integer
             Dim LongeurChercher As Integer
             Do While Not RecordsetBudgetsFiltrer.EOF
-                LongeurChaine = Len(RecordsetBudgetsFiltrer.Fields("").Value)
+                LongeurChaine = Len(RecordsetBudgetsFiltrer.Fields("Identification").Value)
                 Select Case LongeurChercher
                     Case Is <= 0
                         LongeurChercher = LongeurChaine
@@ -438,7 +442,7 @@ Module Operations_Sur_Tableau_Budgets
                     Case LongeurChercher
                     Case Is < LongeurChercher
                         ResultatChercheId = RecordsetBudgetsFiltrer.Fields("Identification").Value
-                        LongeurChercher = Len(RecordsetBudgetsFiltrer.Fields("").Value)
+                        LongeurChercher = Len(RecordsetBudgetsFiltrer.Fields("Identification").Value)
                     Case Is > LongeurChercher
                 End Select
                 RecordsetBudgetsFiltrer.MoveNext()
