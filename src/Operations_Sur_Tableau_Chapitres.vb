@@ -124,7 +124,7 @@ Module Operations_Sur_Tableau_Chapitres
         Else
             Do While Not RecordsetUnChapitre.EOF
                 IndexLigneTableau = IndexLigneTableau + 1
-                MicrosoftFlexGrid.Rows = IndexLigneTableau + 1
+                MicrosoftFlexGrid.Rows = Math.Max(MicrosoftFlexGrid.Rows, 5)
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnChapitre.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUnChapitre.Fields("ID_Section").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUnChapitre.Fields("ID_Minister").Value
@@ -160,6 +160,7 @@ Module Operations_Sur_Tableau_Chapitres
     Sub Replace_Identificateur_Chapitre_Sur_Grid(ByVal MicrosoftFlexGrid As AxMSFlexGridLib.AxMSFlexGrid, ByVal IndexColone As Integer)
         Dim IndexLigneTableau As Integer
         Dim Bloqeur As Boolean
+        Bloqeur = (MicrosoftFlexGrid.Rows <= 1)
 
 Loop_Tant_Que:  While Not (Bloqeur)
             IndexLigneTableau = IndexLigneTableau + 1
@@ -445,7 +446,7 @@ Loop_Tant_Que:  While Not (Bloqeur)
             Return False
         Else
             'Récupération des données à partir des modéles de TROUVER.
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUnChapitre.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_Chapitre.Text = RecordsetUnChapitre.Fields("Identification").Value
             FenetreSelectionner.EtiquetteID_Section.Text = RecordsetUnChapitre.Fields("ID_Section").Value
             FenetreSelectionner.EtiquetteID_Minister.Text = RecordsetUnChapitre.Fields("ID_Minister").Value
             FenetreSelectionner.EtiquetteCodification.Text = RecordsetUnChapitre.Fields("Codification").Value
