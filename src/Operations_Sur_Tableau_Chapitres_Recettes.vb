@@ -123,7 +123,6 @@ Module Operations_Sur_Tableau_Chapitres_Recettes
         Else
             Do While RecordsetUnChapitreRecette.EOF = False
                 i = i + 1
-                MicrosoftFlexGrid.Rows = i + 1
                 MicrosoftFlexGrid.set_TextMatrix(0, 1, CStr(RecordsetUnChapitreRecette.Fields("Identification").Value))
                 MicrosoftFlexGrid.set_TextMatrix(1, 1, CStr(RecordsetUnChapitreRecette.Fields("ID_Minister").Value))
                 MicrosoftFlexGrid.set_TextMatrix(2, 1, CStr(RecordsetUnChapitreRecette.Fields("Codification").Value))
@@ -457,6 +456,7 @@ Module Operations_Sur_Tableau_Chapitres_Recettes
         If RecordsetUnChapitreRecette.EOF = True Then
 
             FenetreSelectionner.EtiquetteID_ChapitreRecette.Text = "."
+            FenetreSelectionner.EtiquetteIdentification.Text = "."
             FenetreSelectionner.EtiquetteID_Minister.Text = "."
 
             FenetreSelectionner.EtiquetteCodification.Text = "."
@@ -469,6 +469,7 @@ Module Operations_Sur_Tableau_Chapitres_Recettes
         Else
 
             FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUnChapitreRecette.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_ChapitreRecette.Text = RecordsetUnChapitreRecette.Fields("Identification").Value
             FenetreSelectionner.EtiquetteID_Minister.Text = RecordsetUnChapitreRecette.Fields("ID_Minister").Value
             FenetreSelectionner.EtiquetteCodification.Text = RecordsetUnChapitreRecette.Fields("Codification").Value
             FenetreSelectionner.EtiquetteChapitreRecette.Text = RecordsetUnChapitreRecette.Fields("ChapitreRecette").Value
