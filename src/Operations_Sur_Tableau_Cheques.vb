@@ -160,7 +160,7 @@ Module Operations_Sur_Tableau_Cheques
             Do While Not RecordsetUnCheque.EOF
 
                 Compteur_Ligne += 1
-                MicrosoftFlexGrid.Rows = Compteur_Ligne + 1
+                If MicrosoftFlexGrid.Rows < Compteur_Ligne + 1 Then MicrosoftFlexGrid.Rows = Compteur_Ligne + 1
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnCheque.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUnCheque.Fields("ID_Journee").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUnCheque.Fields("Numero").Value
@@ -207,6 +207,8 @@ Module Operations_Sur_Tableau_Cheques
         Dim I_Index As Integer
         Dim boolForArret As Boolean
         boolIdentifiant_idJournee = True
+
+        If MicrosoftFlexGrid.Rows <= 1 Then Exit Sub
 
         IF_Change_identifiant_Cheque:
         Do
@@ -551,7 +553,7 @@ Module Operations_Sur_Tableau_Cheques
             Selection_Un_Cheque = False
         Else
 
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUnCheque.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_Montant.Text = RecordsetUnCheque.Fields("Identification").Value
             FenetreSelectionner.EtiquetteID_Journee.Text = RecordsetUnCheque.Fields("ID_Journee").Value
             FenetreSelectionner.EtiquetteNumero.Text = RecordsetUnCheque.Fields("Numero").Value
             FenetreSelectionner.EtiquetteMontant.Text = RecordsetUnCheque.Fields("Montant").Value
