@@ -122,7 +122,7 @@ Module Operations_Sur_Tableau_Depenses_Horts_Budgetaires
             ' the last one is what stays on screen.
             While RecordsetUneDepenseHortBudgetaire.EOF = False
                 W += 1
-                MicrosoftFlexGrid.Rows = W + 1
+                MicrosoftFlexGrid.Rows = 7
                 MicrosoftFlexGrid.set_TextMatrix(0, 1, CStr(RecordsetUneDepenseHortBudgetaire.Fields("Identification").Value))
                 MicrosoftFlexGrid.set_TextMatrix(1, 1, CStr(RecordsetUneDepenseHortBudgetaire.Fields("ID_Etablissement").Value))
                 MicrosoftFlexGrid.set_TextMatrix(2, 1, CStr(RecordsetUneDepenseHortBudgetaire.Fields("Gestion").Value))
