@@ -122,6 +122,7 @@ Module Operations_Sur_Tableau_Details_Mandats_Budgetaires
         If RecordsetDetailsMandatsBudgetairesFiltrer.EOF Then
             ' With no rows, the grid is cut back to the header row only.
             MicrosoftFlexGrid.Rows = 1
+            RecordsetDetailsMandatsBudgetairesFiltrer.Close()
             Exit Sub
         End If
         MicrosoftFlexGrid.Col = 3
@@ -152,14 +153,15 @@ Module Operations_Sur_Tableau_Details_Mandats_Budgetaires
             MicrosoftFlexGrid.TextMatrix(3, 1) = ""
             MicrosoftFlexGrid.TextMatrix(4, 1) = ""
             MicrosoftFlexGrid.TextMatrix(5, 1) = ""
+            RecordsetUnDetailMandatBudgetaire.Close()
             Exit Sub
         End If
-        MicrosoftFlexGrid.Col = 3
+        MicrosoftFlexGrid.Col = 1
         ' Each match overwrites the same cells in column 1. If several Identifications match, the
         ' grid shows the last one.
         Do While RecordsetUnDetailMandatBudgetaire.EOF = False
             I = I + 1
-            MicrosoftFlexGrid.Rows = I + 1
+            MicrosoftFlexGrid.Rows = Math.Max(MicrosoftFlexGrid.Rows, I + 1)
             MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnDetailMandatBudgetaire.Fields("Identification").Value
             MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUnDetailMandatBudgetaire.Fields("ID_Article").Value
             MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUnDetailMandatBudgetaire.Fields("ID_Mandat").Value
@@ -199,7 +201,7 @@ Module Operations_Sur_Tableau_Details_Mandats_Budgetaires
         Dim CompteurLigne As Integer
         Dim FinDeRechercherValeurDansTable As Boolean
         'Exécution de la générérer de la procédure
-        Do While FinDeRechercherValeurDansTable = False
+        Do While FinDeRechercherValeurDansTable = False AndAlso CompteurLigne + 1 < MicrosoftFlexGrid.Rows
             CompteurLigne = CompteurLigne + 1
             ' The counter goes up before the first read, so row 0, the header, is never looked up.
             ' A cell with no matching Identification is left as it is. A match replaces the
@@ -463,7 +465,7 @@ Module Operations_Sur_Tableau_Details_Mandats_Budgetaires
                 FenetreSelectionner.EtiquetteAnneGestion.Text = RecordsetUnDetailMandatBudgetaire.Fields("AnneGestion").Value
                 Selection_Un_Detail_Mandat_Budgetaire = True
             Case Else
-                FenetreSelectionner.EtiquetteID_ID_Article.Text = PointAffichable
+                FenetreSelectionner.EtiquetteIdentification.Text = PointAffichable
                 FenetreSelectionner.EtiquetteID_Article.Text = PointAffichable
                 FenetreSelectionner.EtiquetteID_Mandat.Text = PointAffichable
                 FenetreSelectionner.EtiquetteMontant.Text = PointAffichable
