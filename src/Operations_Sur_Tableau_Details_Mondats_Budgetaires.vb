@@ -114,10 +114,10 @@ Module Operations_Sur_Tableau_Details_Mondats_Budgetaires
             MicrosoftFlexGrid.set_TextMatrix(5, 1, "")
         Else
             ' mets les données dans la table (Gride )
-            MicrosoftFlexGrid.Col = 3 'va à la premiére collone
+            MicrosoftFlexGrid.Col = 1 'va à la premiére collone
             While Not RecordsetUnDetailMondatBudgetaire.EOF
                 index = index + 1
-                MicrosoftFlexGrid.Rows = index + 1 'créer une nouvelle ligne dans la table (Grid)
+                If MicrosoftFlexGrid.Rows < index + 1 Then MicrosoftFlexGrid.Rows = index + 1 'créer une nouvelle ligne dans la table (Grid)
                 MicrosoftFlexGrid.set_TextMatrix(0, 1, RecordsetUnDetailMondatBudgetaire.Fields("Identification").Value)
                 MicrosoftFlexGrid.set_TextMatrix(1, 1, RecordsetUnDetailMondatBudgetaire.Fields("ID_Article").Value)
                 MicrosoftFlexGrid.set_TextMatrix(2, 1, RecordsetUnDetailMondatBudgetaire.Fields("ID_Mondat").Value)
@@ -173,7 +173,7 @@ Module Operations_Sur_Tableau_Details_Mondats_Budgetaires
 
             End Select
             Select Case index
-                Case MicrosoftFlexGrid.Rows
+                Case Is >= MicrosoftFlexGrid.Rows - 1
                     Stop_Traitement = True
                 Case Else
                     Stop_Traitement = False
