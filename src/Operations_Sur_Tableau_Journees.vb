@@ -31,9 +31,9 @@ Module Operations_Sur_Tableau_Journees
     ''' </summary>
     Public JourneeCharger As Journee
     ''' <summary>
-    ''' Holds the identifier found by Rechercher_La_Journee_Court, not a date taken from the record.
+    ''' Holds the identifier found by Rechercher_La_Journee_Court.
     ''' </summary>
-    Public DateJourneeJourneeCourt As Date
+    Public IdentificationJourneeCourt As String
 
 
     ''' <summary>
@@ -146,7 +146,7 @@ Module Operations_Sur_Tableau_Journees
             ' matches the last one read is shown.
             While RecordsetUneJournee.EOF = False
                 i = (i + 1)
-                MicrosoftFlexGrid.Rows = i + 1
+                MicrosoftFlexGrid.Rows = 8
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUneJournee.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUneJournee.Fields("DateJournee").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUneJournee.Fields("Montant").Value
@@ -316,9 +316,9 @@ Module Operations_Sur_Tableau_Journees
 
         Else
 
-            ' This must follow Rechercher_La_Journee_Court, which set DateJourneeJourneeCourt;
+            ' This must follow Rechercher_La_Journee_Court, which set IdentificationJourneeCourt;
             ' JourneeCharger then holds the record shown below.
-            Charger_Une_Journee(DateJourneeJourneeCourt)
+            Charger_Une_Journee(IdentificationJourneeCourt)
 
             Fenetre.EtiquetteID_DateJournee.Text = JourneeCharger.Identification
             Fenetre.ZoneTexteDateJournee.Text = JourneeCharger.DateJournee
@@ -637,7 +637,7 @@ Module Operations_Sur_Tableau_Journees
             End While
             ' This holds the identifier of the shortest match. Proposer_Une_Journee_Plus_Court
             ' then passes it to Charger_Une_Journee.
-            DateJourneeJourneeCourt = IdCourt
+            IdentificationJourneeCourt = IdCourt
             Rechercher_La_Journee_Court = True
         End If
         RecordsetJourneesFiltrer.Close()
