@@ -112,7 +112,7 @@ Module Operations_Sur_Tableau_Mandats_Budgetaires
     Else
       While RecordsetUnMandatBudgetaire.EOF = False
         l = l + 1
-        MicrosoftFlexGrid.Rows = l + 1
+        If MicrosoftFlexGrid.Rows < 5 Then MicrosoftFlexGrid.Rows = 5
         MicrosoftFlexGrid.set_TextMatrix(0, 1, RecordsetUnMandatBudgetaire.Fields("Identification").Value)
         MicrosoftFlexGrid.set_TextMatrix(1, 1, RecordsetUnMandatBudgetaire.Fields("ID_Etablissement").Value)
         MicrosoftFlexGrid.set_TextMatrix(2, 1, RecordsetUnMandatBudgetaire.Fields("Numero").Value)
@@ -310,6 +310,7 @@ Module Operations_Sur_Tableau_Mandats_Budgetaires
     Else
       Ajouter_Un_Mandat_Budgetaire = False
     End If
+    RecordsetMandatsBudgetairesFiltrer.Close()
 
   End Function
 
@@ -405,7 +406,7 @@ Module Operations_Sur_Tableau_Mandats_Budgetaires
       FenetreSelectionner.EtiquetteMontantBrut.Text = "."
       Selection_Un_Mandat_Budgetaire = False
     Else
-      FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUnMandatBudgetaire.Fields("Identification").Value
+      FenetreSelectionner.EtiquetteID_Numero.Text = RecordsetUnMandatBudgetaire.Fields("Identification").Value
       FenetreSelectionner.EtiquetteID_Etablissement.Text = RecordsetUnMandatBudgetaire.Fields("ID_Etablissement").Value
       FenetreSelectionner.EtiquetteNumero.Text = RecordsetUnMandatBudgetaire.Fields("Numero").Value
       FenetreSelectionner.EtiquetteDateMandat.Text = RecordsetUnMandatBudgetaire.Fields("DateMandat").Value
