@@ -13,7 +13,7 @@ Module Operations_Sur_Tableau_Mandats_Journees
     '
     '===========================Variable Mandat Journee==========================================
     Public MandatJourneeCharger As MandatJournee
-    Public ID_MandatMandatJourneeCourt As Date
+    Public ID_MandatMandatJourneeCourt As String
     '
     '************************************************************************************
     '                           OPERATIONS RECORDSET
@@ -116,7 +116,7 @@ Module Operations_Sur_Tableau_Mandats_Journees
             ' Each record overwrites the same three cells, so only the last match stays visible.
             Do While RecordsetUnMandatJournee.EOF = 0
                 NumeroDeLigne += 1
-                MicrosoftFlexGrid.Rows = NumeroDeLigne + 1
+                MicrosoftFlexGrid.Rows = 3
                 MicrosoftFlexGrid.set_TextMatrix(0, 1, RecordsetUnMandatJournee.Fields("Identification").Value)
                 MicrosoftFlexGrid.set_TextMatrix(1, 1, RecordsetUnMandatJournee.Fields("ID_Mandat").Value)
                 MicrosoftFlexGrid.set_TextMatrix(2, 1, RecordsetUnMandatJournee.Fields("ID_Journee").Value)
