@@ -99,6 +99,7 @@ Module Operations_Sur_Tableau_Ministers
         ' With no match, only the header row is kept.
         If RecordsetMinistersFiltrer.EOF = True Then
             MicrosoftFlexGrid.Rows = 1
+            RecordsetMinistersFiltrer.Close()
             Exit Sub
         End If
 
@@ -127,6 +128,7 @@ Module Operations_Sur_Tableau_Ministers
             MicrosoftFlexGrid.TextMatrix(0, 1) = ""
             MicrosoftFlexGrid.TextMatrix(1, 1) = ""
 
+            RecordsetUnMinister.Close()
             Exit Sub
         End If
 
