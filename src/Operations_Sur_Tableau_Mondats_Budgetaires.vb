@@ -122,7 +122,7 @@ Module Operations_Sur_Tableau_Mondats_Budgetaires
             Do While Not RecordsetUnMondatBudgetaire.EOF
 
                 I = I + 1
-                MicrosoftFlexGrid.Rows = I + 1
+                MicrosoftFlexGrid.Rows = Math.Max(MicrosoftFlexGrid.Rows, 5)
                 ' Each pass overwrites the same cells, so when several rows match, the last one is
                 ' shown.
                 MicrosoftFlexGrid.set_TextMatrix(0, 1, RecordsetUnMondatBudgetaire.Fields("Identification").Value)
@@ -269,7 +269,7 @@ Module Operations_Sur_Tableau_Mondats_Budgetaires
             Fenetre.EtiquetteID_Numero.Text = "00000"
         Else
 
-            Charger_Un_Mondat_Budgetaire(NumeroMondatBudgetaireCourt)
+            Charger_Un_Mondat_Budgetaire(Format(NumeroMondatBudgetaireCourt, "00000"))
 
             Fenetre.EtiquetteID_Numero.Text = MondatBudgetaireCharger.Identification
             Fenetre.EtiquetteID_Etablissement.Text = MondatBudgetaireCharger.ID_Etablissement
@@ -435,7 +435,7 @@ Module Operations_Sur_Tableau_Mondats_Budgetaires
             RecordsetUnMondatBudgetaire.Close()
             Return False
         Else
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUnMondatBudgetaire.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_Numero.Text = RecordsetUnMondatBudgetaire.Fields("Identification").Value
             FenetreSelectionner.EtiquetteID_Etablissement.Text = RecordsetUnMondatBudgetaire.Fields("ID_Etablissement").Value
             FenetreSelectionner.EtiquetteNumero.Text = RecordsetUnMondatBudgetaire.Fields("Numero").Value
             FenetreSelectionner.EtiquetteDateMondat.Text = RecordsetUnMondatBudgetaire.Fields("DateMondat").Value
