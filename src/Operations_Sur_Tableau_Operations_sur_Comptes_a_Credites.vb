@@ -112,7 +112,7 @@ Module Operations_Sur_Tableau_Operations_sur_Comptes_a_Credites
         Else
             Do While RecordsetUneOperationsurCompteaCredite.EOF = False
                 i = i + 1 ' Incrémentation du compteur de ligne.
-                MicrosoftFlexGrid.Rows = (i + 1) ' Agrandissement du Grid.
+                If MicrosoftFlexGrid.Rows < (i + 1) Then MicrosoftFlexGrid.Rows = (i + 1) ' Agrandissement du Grid.
 
                 MicrosoftFlexGrid.TextMatrix(0, 1) = CStr(RecordsetUneOperationsurCompteaCredite.Fields("Identification").Value)
                 MicrosoftFlexGrid.TextMatrix(1, 1) = CStr(RecordsetUneOperationsurCompteaCredite.Fields("ID_Etablissement").Value)
@@ -146,7 +146,7 @@ Module Operations_Sur_Tableau_Operations_sur_Comptes_a_Credites
 
     Sub Replace_Identificateur_Operation_sur_Compte_a_Credite_Sur_Grid(ByVal MicrosoftFlexGrid As AxMSFlexGrid, ByVal IndexColone As Integer)
         Dim Compteur As Integer
-        Dim BooleanFinGrid As Boolean
+        Dim BooleanFinGrid As Boolean = (MicrosoftFlexGrid.Rows <= 1)
         Do Until BooleanFinGrid = True
             Compteur = Compteur + 1 ' Incrémentation du compteur de ligne.
             ' Row 0 holds the column titles, so the scan starts at row 1. Each identifier that
