@@ -142,12 +142,13 @@ Module Operations_Sur_Tableau_Precomptes_Mandats
             MicrosoftFlexGrid.set_TextMatrix(4, 1, "")
             MicrosoftFlexGrid.set_TextMatrix(5, 1, "")
             MicrosoftFlexGrid.set_TextMatrix(6, 1, "")
+            RecordsetUnPrecompteMandat.Close()
             Exit Sub
         End If
 
         Do While RecordsetUnPrecompteMandat.EOF = False
             NbreLigne = NbreLigne + 1
-            MicrosoftFlexGrid.Rows = NbreLigne + 1
+            MicrosoftFlexGrid.Rows = 7
 
             ' Fields go down column 1, one per row, matching the labels set by
             ' Redimonsionner_Grid_Proprieter_Tableau_Precomptes_Mandats.
@@ -196,7 +197,7 @@ Module Operations_Sur_Tableau_Precomptes_Mandats
         Dim Chargement_Sastifaisant As Boolean = True
         Dim fin As Boolean
 
-        Do While fin = False
+        Do While fin = False And i < MicrosoftFlexGrid.Rows - 1
             i = i + 1
             ' Each successful load overwrites PrecompteMandatCharger, which is read on the next
             ' line.
@@ -209,10 +210,8 @@ Module Operations_Sur_Tableau_Precomptes_Mandats
             End Select
 
             Select Case i
-                Case MicrosoftFlexGrid.Rows
+                Case Is >= MicrosoftFlexGrid.Rows - 1
                     fin = True
-                Case Else
-                    fin = False
             End Select
         Loop
 
@@ -490,7 +489,7 @@ Module Operations_Sur_Tableau_Precomptes_Mandats
 
         Else
 
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUnPrecompteMandat.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_ID_Mandat.Text = RecordsetUnPrecompteMandat.Fields("Identification").Value
             FenetreSelectionner.EtiquetteID_Etablissement.Text = RecordsetUnPrecompteMandat.Fields("ID_Etablissement").Value
             FenetreSelectionner.EtiquetteID_Mandat.Text = RecordsetUnPrecompteMandat.Fields("ID_Mandat").Value
             FenetreSelectionner.EtiquetteID_Section.Text = RecordsetUnPrecompteMandat.Fields("ID_Section").Value
