@@ -128,7 +128,7 @@ Module Operations_Sur_Tableau_Precomptes_Mondats
         Else
             While Not RecordsetUnPrecompteMondat.EOF
                 NumRowGrid = NumRowGrid + 1
-                MicrosoftFlexGrid.Rows = NumRowGrid + 1
+                MicrosoftFlexGrid.Rows = 7
                 ' Values go in column 1, rows 0 to 6, beside the labels set by
                 ' Redimonsionner_Grid_Proprieter_Tableau_Precomptes_Mondats.
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnPrecompteMondat.Fields("Identification").Value
@@ -170,7 +170,7 @@ Module Operations_Sur_Tableau_Precomptes_Mondats
         Dim NumRowGrid As Integer
         Dim Complete As Boolean
 
-        While Complete <> True
+        While Complete <> True And NumRowGrid < MicrosoftFlexGrid.Rows - 1
             ' Row 0 is the header, so the walk starts at row 1 and stops after row Rows - 1.
             NumRowGrid = NumRowGrid + 1
             Select Case Charger_Un_Precompte_Mondat(MicrosoftFlexGrid.TextMatrix(NumRowGrid, IndexColone))
@@ -449,7 +449,7 @@ Module Operations_Sur_Tableau_Precomptes_Mondats
         If RecordsetUnPrecompteMondat.EOF Then
             With FenetreSelectionner
                 ' A "." in every label marks that the selected entry was not found.
-                .EtiquetteID_ID_Mondat.Text = "."
+                .EtiquetteIdentification.Text = "."
                 .EtiquetteID_Etablissement.Text = "."
                 .EtiquetteID_Mondat.Text = "."
                 .EtiquetteID_Section.Text = "."
