@@ -155,7 +155,7 @@ Module Operations_Sur_Tableau_Recettes_Horts_Budgetaires
 
                 i = i + 1
 
-                MicrosoftFlexGrid.Rows = i + 1
+                MicrosoftFlexGrid.Rows = 7
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUneRecetteHortBudgetaire.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUneRecetteHortBudgetaire.Fields("ID_Rubrique").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUneRecetteHortBudgetaire.Fields("ID_Etablissement").Value
@@ -163,7 +163,7 @@ Module Operations_Sur_Tableau_Recettes_Horts_Budgetaires
                 MicrosoftFlexGrid.TextMatrix(4, 1) = RecordsetUneRecetteHortBudgetaire.Fields("Recette").Value
                 MicrosoftFlexGrid.TextMatrix(5, 1) = RecordsetUneRecetteHortBudgetaire.Fields("DateSizer").Value
                 MicrosoftFlexGrid.TextMatrix(6, 1) = Chaine_Montant(RecordsetUneRecetteHortBudgetaire.Fields("Montant").Value)
-                MicrosoftFlexGrid.ColAlignment(6) = 7
+                MicrosoftFlexGrid.ColAlignment(1) = 7
 
                 RecordsetUneRecetteHortBudgetaire.MoveNext()
 
@@ -225,7 +225,7 @@ Module Operations_Sur_Tableau_Recettes_Horts_Budgetaires
 
             ' Scanning starts at row 1 because row 0 holds the headers.
             Select Case i
-                Case MicrosoftFlexGrid.Rows
+                Case MicrosoftFlexGrid.Rows - 1
 
                     Arret = True
 
