@@ -554,7 +554,7 @@ Module Operations_Sur_Tableau_Mandats_Budgetaires
   Public Sub Mandats_Gestion_Etablissement(ByVal ID_Etablissement As String, ByVal DateGestion As Date)
     Dim Requette As String
     'Gestion
-    Requette = "Select SUM(MontantBrut) as TotalMandats From Mandats_Budgetaires Where ID_Etablissement Like '" & Replace(ID_Etablissement, "'", "''") & "' and DateMandat Between#" & Year(DateGestion) & "/01/01 #and#" & Format(DateGestion, "yyyy/MM/dd") & "#"
+    Requette = "Select SUM(MontantBrut) as TotalMandats From Mandats_Budgetaires Where ID_Etablissement Like '" & Replace(ID_Etablissement, "'", "''") & "' and DateMandat Between#" & Year(DateGestion) & "/01/01 #and#" & Format(DateGestion, "yyyy\/MM\/dd") & "#"
     Ouvrir_Tableau_Mandats_Budgetaires_Filtrer(Requette)
     MandatGestion.Gestion = 0
     ' SUM over no matching rows returns Null, which is stored as 0.

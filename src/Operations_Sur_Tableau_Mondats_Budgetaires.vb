@@ -577,7 +577,7 @@ Module Operations_Sur_Tableau_Mondats_Budgetaires
     Public Sub Mondats_Gestion_Etablissement(ByVal ID_Etablissement As String, ByVal DateGestion As Date)
 
         Dim Requette As String
-        Requette = "Select SUM(MontantBrut) as TotalMondats From Mondats_Budgetaires Where ID_Etablissement Like '" & Replace(ID_Etablissement, "'", "''") & "' and DateMondat Between#" & Year(DateGestion) & "/01/01 #and#" & Format(DateGestion, "yyyy/MM/dd") & "#"
+        Requette = "Select SUM(MontantBrut) as TotalMondats From Mondats_Budgetaires Where ID_Etablissement Like '" & Replace(ID_Etablissement, "'", "''") & "' and DateMondat Between#" & Year(DateGestion) & "/01/01 #and#" & Format(DateGestion, "yyyy\/MM\/dd") & "#"
 
         Ouvrir_Tableau_Mondats_Budgetaires_Filtrer(Requette)
         MondatGestion.Gestion = 0

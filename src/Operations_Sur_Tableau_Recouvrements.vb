@@ -98,6 +98,7 @@ Module Operations_Sur_Tableau_Recouvrements
         ' An empty result leaves only the header row, row 0.
         If RecordsetRecouvrementsFiltrer.EOF Then
             MicrosoftFlexGrid.Rows = 1
+            RecordsetRecouvrementsFiltrer.Close()
             Exit Sub
         End If
 
@@ -162,6 +163,7 @@ Module Operations_Sur_Tableau_Recouvrements
         Ouvrir_Tableau_Recouvrements_Filtrer(Requette)
         If RecordsetRecouvrementsFiltrer.EOF Then
             MicrosoftFlexGrid.Rows = 1
+            RecordsetRecouvrementsFiltrer.Close()
             Exit Sub
         End If
 
@@ -198,6 +200,7 @@ Module Operations_Sur_Tableau_Recouvrements
         Ouvrir_Tableau_Recouvrements_Filtrer(RequetteFilter)
         If RecordsetRecouvrementsFiltrer.EOF Then
             MicrosoftFlexGrid.Rows = 1
+            RecordsetRecouvrementsFiltrer.Close()
             Exit Sub
         End If
 
@@ -251,6 +254,7 @@ Module Operations_Sur_Tableau_Recouvrements
             MicrosoftFlexGrid.set_TextMatrix(2, 1, "")
             MicrosoftFlexGrid.set_TextMatrix(3, 1, "")
             MicrosoftFlexGrid.set_TextMatrix(4, 1, "")
+            RecordsetUnRecouvrement.Close()
             Exit Sub
         End If
 
@@ -259,7 +263,7 @@ Module Operations_Sur_Tableau_Recouvrements
         ' read is what stays displayed.
         While RecordsetUnRecouvrement.EOF = False
             i = i + 1
-            MicrosoftFlexGrid.Rows = i + 1
+            If MicrosoftFlexGrid.Rows < 5 Then MicrosoftFlexGrid.Rows = 5
 
             MicrosoftFlexGrid.set_TextMatrix(0, 1, RecordsetUnRecouvrement.Fields("Identification").Value)
             MicrosoftFlexGrid.set_TextMatrix(1, 1, RecordsetUnRecouvrement.Fields("ID_Etablissement").Value)
@@ -298,6 +302,7 @@ Module Operations_Sur_Tableau_Recouvrements
         Dim i As Integer
         Replace_Identificateur_Recouvrement_Sur_Grid_Encore:
         i = i + 1
+        If i >= MicrosoftFlexGrid.Rows Then Exit Sub
         ' Replaces each recovery Identification in column IndexColone with its ID_Etablissement;
         ' cells that match no recovery keep their text. Counting starts at row 1, which skips the
         ' header.
@@ -582,7 +587,7 @@ Module Operations_Sur_Tableau_Recouvrements
 
         'Vérifier si l'enregistrement existe ou non
         If RecordsetUnRecouvrement.EOF Then
-            FenetreSelectionner.EtiquetteID_TitrePerceptionEmis.Text = "."
+            FenetreSelectionner.EtiquetteIdentification.Text = "."
             FenetreSelectionner.EtiquetteID_Etablissement.Text = "."
             FenetreSelectionner.EtiquetteID_TitrePerceptionEmis.Text = "."
             FenetreSelectionner.EtiquetteDateRecouvrement.Text = "."
@@ -641,7 +646,7 @@ Module Operations_Sur_Tableau_Recouvrements
 
         ' The trailing % makes this a prefix search: every title that begins with the typed text
         ' matches.
-        Dim Requete As String = "Select * From Recouvrements Where TitrePerceptionEmis Like '" & Replace(TexteaChercher, "'", "''") & "%'"
+        Dim Requete As String = "Select * From Recouvrements Where ID_TitrePerceptionEmis Like '" & Replace(TexteaChercher, "'", "''") & "%'"
 
         ' Ouvrir le Tableau "Recouvrements"
         Ouvrir_Tableau_Recouvrements_Filtrer(Requete)
@@ -657,7 +662,7 @@ Module Operations_Sur_Tableau_Recouvrements
         Dim Nombre_caractere As Integer
 
         While RecordsetRecouvrementsFiltrer.EOF = False
-            Nombre_caractere = Len(RecordsetRecouvrementsFiltrer.Fields("TitrePerceptionEmis").Value)
+            Nombre_caractere = Len(RecordsetRecouvrementsFiltrer.Fields("ID_TitrePerceptionEmis").Value)
 
             ' Plus_Petite_Longeur starts at 0, so the first record seeds the search; a zero-length
             ' title keeps it at 0 and lets the next record seed it again.
@@ -674,7 +679,7 @@ Module Operations_Sur_Tableau_Recouvrements
 
                 Case Is < Plus_Petite_Longeur
                     Plus_Petite_Longeur_ChaineCaractere = RecordsetRecouvrementsFiltrer.Fields("Identification").Value
-                    Plus_Petite_Longeur = Len(RecordsetRecouvrementsFiltrer.Fields("TitrePerceptionEmis").Value)
+                    Plus_Petite_Longeur = Len(RecordsetRecouvrementsFiltrer.Fields("ID_TitrePerceptionEmis").Value)
 
                 Case Is > Plus_Petite_Longeur
 
@@ -776,7 +781,7 @@ Module Operations_Sur_Tableau_Recouvrements
         ' Totals recoveries from 1 January of DateGestion's year up to DateGestion itself. The
         ' date is written as yyyy/MM/dd inside # delimiters so the literal does not depend on
         ' regional date settings.
-        Requete = "Select SUM(Montant) as TotalRecouvrement From Recouvrements Where ID_Etablissement Like '" & Replace(ID_Etablissement, "'", "''") & "' and DateRecouvrement Between #" & Year(DateGestion) & "/01/01 # and #" & Format(DateGestion, "yyyy/MM/dd") & "#"
+        Requete = "Select SUM(Montant) as TotalRecouvrement From Recouvrements Where ID_Etablissement Like '" & Replace(ID_Etablissement, "'", "''") & "' and DateRecouvrement Between #" & Year(DateGestion) & "/01/01 # and #" & Format(DateGestion, "yyyy\/MM\/dd") & "#"
 
         ' Ouvrir le Tableau "Recouvrements"
         Ouvrir_Tableau_Recouvrements_Filtrer(Requete)
