@@ -105,7 +105,7 @@ Module Operations_Sur_Tableau_Rubriques
         Else
             While Not RecordsetUneRubrique.EOF
                 n = n + 1
-                MicrosoftFlexGrid.Rows = n + 1
+                MicrosoftFlexGrid.Rows = 3
                 ' If several records match, the last one read is the one shown.
                 MicrosoftFlexGrid.set_TextMatrix(0, 1, RecordsetUneRubrique.Fields.Item("Identification").Value)
                 MicrosoftFlexGrid.set_TextMatrix(1, 1, RecordsetUneRubrique.Fields.Item("Codification").Value)
@@ -137,6 +137,7 @@ Module Operations_Sur_Tableau_Rubriques
     Sub Replace_Identificateur_Rubrique_Sur_Grid(ByVal MicrosoftFlexGrid As AxMSFlexGridLib.AxMSFlexGrid, ByVal IndexColone As Integer)
         Dim n As Integer
         Dim SortieDeLaBoucle As Boolean
+        SortieDeLaBoucle = MicrosoftFlexGrid.Rows <= 1
 
         While SortieDeLaBoucle = False
 
@@ -390,7 +391,7 @@ Module Operations_Sur_Tableau_Rubriques
             Selection_Une_Rubrique = False
         Else
 
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUneRubrique.Fields.Item("Identification").Value
+            FenetreSelectionner.EtiquetteID_Rubrique.Text = RecordsetUneRubrique.Fields.Item("Identification").Value
             FenetreSelectionner.EtiquetteCodification.Text = RecordsetUneRubrique.Fields.Item("Codification").Value
             FenetreSelectionner.EtiquetteRubrique.Text = RecordsetUneRubrique.Fields.Item("Rubrique").Value
 
