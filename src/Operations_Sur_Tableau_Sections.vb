@@ -113,7 +113,7 @@ Module Operations_Sur_Tableau_Sections
         Else
             While Not RecordsetUneSection.EOF
                 Compteur = Compteur + 1
-                MicrosoftFlexGrid.Rows = Compteur + 1
+                MicrosoftFlexGrid.Rows = 4
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUneSection.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUneSection.Fields("Codification").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUneSection.Fields("Section").Value
@@ -148,6 +148,7 @@ Module Operations_Sur_Tableau_Sections
         Dim Compteur As Integer
         Dim Teste As Boolean
 
+        Teste = (MicrosoftFlexGrid.Rows <= 1)
         While Teste = False
 
             ' Row 0 holds the headers, so the walk starts at row 1.
@@ -158,7 +159,7 @@ Module Operations_Sur_Tableau_Sections
                 Case 0
                     Teste = False
 
-                Case 1
+                Case True
                     ' Replaces an identifier with its codification; identifiers with no matching
                     ' row are left as they are.
                     MicrosoftFlexGrid.TextMatrix(Compteur, IndexColone) = SectionCharger.Codification
@@ -422,7 +423,7 @@ Module Operations_Sur_Tableau_Sections
             FenetreSelectionner.EtiquetteID_Minister.Text = "."
             Selection_Une_Section = False
         Else
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUneSection.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_Section.Text = RecordsetUneSection.Fields("Identification").Value
             FenetreSelectionner.EtiquetteCodification.Text = RecordsetUneSection.Fields("Codification").Value
             FenetreSelectionner.EtiquetteSection.Text = RecordsetUneSection.Fields("Section").Value
             FenetreSelectionner.EtiquetteID_Minister.Text = RecordsetUneSection.Fields("ID_Minister").Value
