@@ -155,7 +155,7 @@ Module Operations_Sur_Tableau_Titres_Annulations
         Else
             While Not RecordsetUnTitreAnnulation.EOF
                 Ligne = Ligne + 1
-                MicrosoftFlexGrid.Rows = Ligne + 1
+                MicrosoftFlexGrid.Rows = 5
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnTitreAnnulation.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUnTitreAnnulation.Fields("ID_TitrePerceptionEmis").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUnTitreAnnulation.Fields("Numero").Value
@@ -533,6 +533,7 @@ Module Operations_Sur_Tableau_Titres_Annulations
         Else
             Reduction_Titre_Perception_Emis = RecordsetTitresAnnulationsFiltrer.Fields("TotalReduction").Value
         End If
+        RecordsetTitresAnnulationsFiltrer.Close()
     End Function
 #End Region
 End Module
