@@ -165,7 +165,7 @@ Module Operations_Sur_Tableau_Titres_Perceptions_Emis
             Dim i As Integer ' Pour Déterminer le nombre de Détail.
             While Not (RecordsetUnTitrePerceptionEmis.EOF)
                 i = i + 1
-                MicrosoftFlexGrid.Rows = i + 1 ' Pour Ajouter Ligne A Ligne
+                MicrosoftFlexGrid.Rows = 7 ' Les sept lignes du détail
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnTitrePerceptionEmis.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUnTitrePerceptionEmis.Fields("ID_Etablissement").Value
                 MicrosoftFlexGrid.TextMatrix(2, 1) = RecordsetUnTitrePerceptionEmis.Fields("ID_ChapitreRecette").Value
@@ -474,7 +474,7 @@ Module Operations_Sur_Tableau_Titres_Perceptions_Emis
         Call Ouvrir_Titre_Perception_Emis(Identification)
         If RecordsetUnTitrePerceptionEmis.EOF Then
             ' A title that is not found shows "." in each label.
-            FenetreSelectionner.EtiquetteID_TitrePerceptionEmis.Text = "."
+            FenetreSelectionner.EtiquetteIdentification.Text = "."
             FenetreSelectionner.EtiquetteID_Etablissement.Text = "."
             FenetreSelectionner.EtiquetteID_ChapitreRecette.Text = "."
             FenetreSelectionner.EtiquetteNumero.Text = "."
