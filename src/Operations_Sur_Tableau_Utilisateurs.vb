@@ -100,7 +100,7 @@ Module Operations_Sur_Tableau_Utilisateurs
             With RecordsetUnUtilisateur
                 Do Until .EOF  'continuer Tant que l'enregistrement n'est pas vide.
                     Compteur = Compteur + 1  'Augmenter le compteur de 1.
-                    MicrosoftFlexGrid.Rows = Compteur + 1  'Augmenter le Nombre de ligne du MSFG User de 1 .
+                    If MicrosoftFlexGrid.Rows < 4 Then MicrosoftFlexGrid.Rows = 4 'S'assurer que le MSFG User a au moins 4 lignes.
                     MicrosoftFlexGrid.set_TextMatrix(0, 1, .Fields("Identification").Value)  'Mettre Le contenue du Champs "Identification" du recordet User dans le textemartix Ligne 0 Colone 1 du grid .
                     MicrosoftFlexGrid.set_TextMatrix(1, 1, .Fields("Nom").Value)  'Mettre Le contenue du Champs "Nom" du recordet User dans le textemartix Ligne 1 Colone 1 du grid .
                     MicrosoftFlexGrid.set_TextMatrix(2, 1, .Fields("Prenom").Value)  'Mettre Le contenue du Champs "Prenom" du recordet User dans le textemartix Ligne 2 Colone 1 du grid .
@@ -129,7 +129,7 @@ Module Operations_Sur_Tableau_Utilisateurs
         Dim Compteur As Integer
         Dim stop_Condition As Boolean
 
-        Do Until stop_Condition = True
+        Do Until stop_Condition = True Or Compteur >= MicrosoftFlexGrid.Rows - 1
             Compteur = Compteur + 1
             Select Case Charger_Un_Utilisateur(MicrosoftFlexGrid.get_TextMatrix(Compteur, IndexColone))
                 Case False
