@@ -102,7 +102,7 @@ Module Operations_Sur_Tableau_Comptes_a_credites
         Else
             Do While RecordsetUnCompteacredite.EOF <> True
                 Rangee = Rangee + 1
-                MicrosoftFlexGrid.Rows = Rangee + 1
+                MicrosoftFlexGrid.Rows = 4
                 ' If several rows match, the values of the last one remain.
                 MicrosoftFlexGrid.TextMatrix(0, 1) = RecordsetUnCompteacredite.Fields("Identification").Value
                 MicrosoftFlexGrid.TextMatrix(1, 1) = RecordsetUnCompteacredite.Fields("Codification").Value
