@@ -16,7 +16,7 @@ Public Class FenetreAjouterModifierUnTitreAnnulation
             Exit Sub
         End If
         ' The character returned by Caractaire_Numero replaces the one typed.
-        e.KeyChar = Caractaire_Numero(e.KeyChar)  '(1/2)(control de la saisie)
+        e.KeyChar = Caractaire_Numero(e.KeyChar)  '(control de la saisie)
     End Sub
     Private Sub ZoneTexteNumero_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ZoneTexteNumero.KeyUp
 
@@ -60,7 +60,7 @@ Public Class FenetreAjouterModifierUnTitreAnnulation
             Exit Sub
         End If
         ' The character returned by Caractaire_Chifre replaces the one typed.
-        e.KeyChar = Caractaire_Chifre(e.KeyChar) '(1/2)(control de la saisie)
+        e.KeyChar = Caractaire_Chifre(e.KeyChar) '(control de la saisie)
     End Sub
     Private Sub ZoneTexteMontant_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ZoneTexteMontant.KeyUp
 
@@ -262,22 +262,22 @@ Public Class FenetreAjouterModifierUnTitreAnnulation
         Dim Controler_Double_TitreAnnulation_Montant As Boolean
         Dim Controler_Numero_TitreAnnulation As Boolean
         Dim TitreAnnulation As TitreAnnulation
-        Dim Difference_MontantTitreAnnulation_MontantReste As Double 'Étape 0 9/14
-        Dim RecetteHortBudgetaire As RecetteHortBudgetaire 'Declaration de la variable en RecetteHortBudgetaire  0/2
-        Dim Recouvrement As Recouvrement 'Declaration de la variable en Recouvrement 0/2
+        Dim Difference_MontantTitreAnnulation_MontantReste As Double
+        Dim RecetteHortBudgetaire As RecetteHortBudgetaire 'Declaration de la variable en RecetteHortBudgetaire
+        Dim Recouvrement As Recouvrement 'Declaration de la variable en Recouvrement
         Dim Juste As Boolean
         Dim action_sur_Retour_Controler As String
 
-        controle_Double_TitreAnnulation_Montant_Message_Erreur = "Taper le montant du TP" '1/2
+        controle_Double_TitreAnnulation_Montant_Message_Erreur = "Taper le montant du TP"
         ' Both bounds are the typed value itself, so the range given to Texte_Chifre is a single
         ' point equal to the input.
-        controle_Double_TitreAnnulation_Montant_critere_Minimum = Val(ZoneTexteMontant.Text) '1/2
-        controle_Double_TitreAnnulation_Montant_critere_Maximum = Val(ZoneTexteMontant.Text) '1/2
+        controle_Double_TitreAnnulation_Montant_critere_Minimum = Val(ZoneTexteMontant.Text)
+        controle_Double_TitreAnnulation_Montant_critere_Maximum = Val(ZoneTexteMontant.Text)
         Juste = Texte_Chifre(ZoneTexteMontant.Text, controle_Double_TitreAnnulation_Montant_critere_Minimum, controle_Double_TitreAnnulation_Montant_critere_Minimum, True, True).Juste
         If Juste = False Then
             Controler_Double_TitreAnnulation_Montant = False
             VariableMessageErreur = controle_Double_TitreAnnulation_Montant_Message_Erreur
-        ElseIf Juste = Tester Then '2/2
+        ElseIf Juste = Tester Then
             Controler_Double_TitreAnnulation_Montant = True
         End If
 
@@ -326,39 +326,39 @@ Public Class FenetreAjouterModifierUnTitreAnnulation
             Controler_Identification_TitreAnnulation = True
         End If
 
-        controle_Double_Titre_MontantReste_Message_Erreur = "Taper le montant du TP" '1/2
+        controle_Double_Titre_MontantReste_Message_Erreur = "Taper le montant du TP"
         ' The order's remaining, collected and total amounts are read from labels filled by the
         ' caller. They are checked the same way as the typed amount, with the value itself as both
         ' bounds.
-        controle_Double_Titre_MontantReste_critere_Minimum = Val(EtiquetteMontantReste.Text) '1/2
-        controle_Double_Titre_MontantReste_critere_Maximum = Val(EtiquetteMontantReste.Text) '1/2
+        controle_Double_Titre_MontantReste_critere_Minimum = Val(EtiquetteMontantReste.Text)
+        controle_Double_Titre_MontantReste_critere_Maximum = Val(EtiquetteMontantReste.Text)
         Juste = Texte_Chifre(EtiquetteMontantReste.Text, controle_Double_Titre_MontantReste_critere_Minimum, controle_Double_Titre_MontantReste_critere_Minimum, True, True).Juste
         If Juste = False Then
             Controler_Double_Titre_MontantReste = False
             VariableMessageErreur = controle_Double_Titre_MontantReste_Message_Erreur
-        ElseIf Juste = Tester Then '2/2
+        ElseIf Juste = Tester Then
             Controler_Double_Titre_MontantReste = True
         End If
 
-        controle_Double_Titre_MontantRecouvrer_Message_Erreur = "Taper le montant du TP" '1/2
-        controle_Double_Titre_MontantRecouvrer_critere_Minimum = Val(EtiquetteMontantRecouvrer.Text) '1/2
-        controle_Double_Titre_MontantRecouvrer_critere_Maximum = Val(EtiquetteMontantRecouvrer.Text) '1/2
+        controle_Double_Titre_MontantRecouvrer_Message_Erreur = "Taper le montant du TP"
+        controle_Double_Titre_MontantRecouvrer_critere_Minimum = Val(EtiquetteMontantRecouvrer.Text)
+        controle_Double_Titre_MontantRecouvrer_critere_Maximum = Val(EtiquetteMontantRecouvrer.Text)
         Juste = Texte_Chifre(EtiquetteMontantRecouvrer.Text, controle_Double_Titre_MontantRecouvrer_critere_Minimum, controle_Double_Titre_MontantRecouvrer_critere_Minimum, True, True).Juste
         If Juste = False Then
             Controler_Double_Titre_MontantRecouvrer = False
             VariableMessageErreur = controle_Double_Titre_MontantRecouvrer_Message_Erreur
-        ElseIf Juste = Tester Then '2/2
+        ElseIf Juste = Tester Then
             Controler_Double_Titre_MontantRecouvrer = True
         End If
 
-        controle_Double_Titre_Montant_Message_Erreur = "Taper le montant du TP" '1/2
-        controle_Double_Titre_Montant_critere_Minimum = Val(EtiquetteMontant.Text) '1/2
-        controle_Double_Titre_Montant_critere_Maximum = Val(EtiquetteMontant.Text) '1/2
+        controle_Double_Titre_Montant_Message_Erreur = "Taper le montant du TP"
+        controle_Double_Titre_Montant_critere_Minimum = Val(EtiquetteMontant.Text)
+        controle_Double_Titre_Montant_critere_Maximum = Val(EtiquetteMontant.Text)
         Juste = Texte_Chifre(EtiquetteMontant.Text, controle_Double_Titre_Montant_critere_Minimum, controle_Double_Titre_Montant_critere_Minimum, True, True).Juste
         If Juste = False Then
             Controler_Double_Titre_Montant = False
             VariableMessageErreur = controle_Double_Titre_Montant_Message_Erreur
-        ElseIf Juste = Tester Then '2/2
+        ElseIf Juste = Tester Then
             Controler_Double_Titre_Montant = True
         End If
 
@@ -427,40 +427,40 @@ Public Class FenetreAjouterModifierUnTitreAnnulation
             ' still due and 500 cancelled the difference is 200: a collection of -200 and an
             ' off-budget revenue of 200 are booked. With 250 cancelled the difference is -50 and
             ' nothing extra is booked.
-            Difference_MontantTitreAnnulation_MontantReste = 0 'Étape 1 de 3/9
+            Difference_MontantTitreAnnulation_MontantReste = 0
             ' CDbl reads the text with the current culture and throws on text it cannot convert.
             ' The checks above used Val, which takes only '.' as the decimal point.
-            Difference_MontantTitreAnnulation_MontantReste = CDbl(ZoneTexteMontant.Text) - CDbl(EtiquetteMontantReste.Text) 'Étape 2 de 3/9
+            Difference_MontantTitreAnnulation_MontantReste = CDbl(ZoneTexteMontant.Text) - CDbl(EtiquetteMontantReste.Text)
             ' A difference of exactly zero books nothing extra. This step runs in both add and
             ' edit mode.
-            If Difference_MontantTitreAnnulation_MontantReste > 0 Then 'Étape 3 de 3/9
-                Recouvrement.Identification = "" '(1/2)
-                Recouvrement.ID_Etablissement = EtiquetteID_Etablissement.Text '(2/2)
-                Recouvrement.ID_TitrePerceptionEmis = EtiquetteID_TitrePerceptionEmis.Text '(3/8)
+            If Difference_MontantTitreAnnulation_MontantReste > 0 Then
+                Recouvrement.Identification = ""
+                Recouvrement.ID_Etablissement = EtiquetteID_Etablissement.Text
+                Recouvrement.ID_TitrePerceptionEmis = EtiquetteID_TitrePerceptionEmis.Text
                 ' The excess over the remaining amount is stored as a negative collection, e.g. a
                 ' difference of 200 gives -200.
-                Recouvrement.Montant = -1 * Difference_MontantTitreAnnulation_MontantReste '(4/5)
+                Recouvrement.Montant = -1 * Difference_MontantTitreAnnulation_MontantReste
                 ' CDate throws if the text is not a date. The date check above is the only guard
                 ' here.
-                Recouvrement.DateRecouvrement = CDate(ZoneTexteDateTitre.Text)  '(6/7)
+                Recouvrement.DateRecouvrement = CDate(ZoneTexteDateTitre.Text)
                 ' The collection and the off-budget revenue are written before the cancellation
                 ' itself. Nothing in this method undoes them if a later write fails.
                 Ajouter_Un_Recouvrement(Recouvrement)
 
                 ' DateSizer gets the raw typed text, not the converted Date.
-                RecetteHortBudgetaire.DateSizer = ZoneTexteDateTitre.Text '(1/3)
+                RecetteHortBudgetaire.DateSizer = ZoneTexteDateTitre.Text
                 ' Gestion is the year of today, not of the typed date. A date from last December
                 ' saved in January is filed under this year.
-                RecetteHortBudgetaire.Gestion = CStr(Year(Date.Today)) '(2/3)
-                RecetteHortBudgetaire.Identification = "" '(3/3)
-                RecetteHortBudgetaire.ID_Etablissement = EtiquetteID_Etablissement.Text '(4/4)
+                RecetteHortBudgetaire.Gestion = CStr(Year(Date.Today))
+                RecetteHortBudgetaire.Identification = ""
+                RecetteHortBudgetaire.ID_Etablissement = EtiquetteID_Etablissement.Text
                 ' CInt rounds to the nearest whole number, and halves go to the even neighbour:
                 ' 200.5 gives 200 and 201.5 gives 202. The negative collection above keeps the
                 ' full Double.
-                RecetteHortBudgetaire.Montant = CInt(Difference_MontantTitreAnnulation_MontantReste) '(6/6)
-                RecetteHortBudgetaire.Recette = "Reduction Titre de perception emis" '(2/4) sens interdirt
-                RecetteHortBudgetaire.ID_Rubrique = "00001" '(3/4) pour l'instant('8/9')
-                Ajouter_Une_Recette_Hort_Budgetaire(RecetteHortBudgetaire) '(3/3)
+                RecetteHortBudgetaire.Montant = CInt(Difference_MontantTitreAnnulation_MontantReste)
+                RecetteHortBudgetaire.Recette = "Reduction Titre de perception emis"
+                RecetteHortBudgetaire.ID_Rubrique = "00001" ' pour l'instant
+                Ajouter_Une_Recette_Hort_Budgetaire(RecetteHortBudgetaire)
             Else
             End If
 
@@ -472,13 +472,13 @@ Public Class FenetreAjouterModifierUnTitreAnnulation
             TitreAnnulation.Identification = EtiquetteIdentification.Text
             ' Add or edit mode is chosen only by the word "Modifier" in the window title, the same
             ' test the colour handlers use. The caller must set the title before saving.
-            If InStr(Me.EtiquetteFenetre.Text, "Modifier") > 0 Then 'Étape 1 de 3/9
-                Modifier_Un_Titre_Annulation(TitreAnnulation)  'Étape 1 de 3/7 3/8
+            If InStr(Me.EtiquetteFenetre.Text, "Modifier") > 0 Then
+                Modifier_Un_Titre_Annulation(TitreAnnulation)
                 ' Disposing closes the window right after the write, so nothing on the form is
                 ' used afterwards.
                 Me.Close()
             Else
-                Ajouter_Un_Titre_Annulation(TitreAnnulation) 'Étape 1 de 3/7 3/8
+                Ajouter_Un_Titre_Annulation(TitreAnnulation)
                 Me.Close()
             End If
         End If
