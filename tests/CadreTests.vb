@@ -77,7 +77,7 @@ Public Class CadreTests
         Sql("INSERT INTO Etablissements VALUES ('00001', '00002', 'H01', 'HOPITAL B', 'ORAN', '4001'), ('00002', '00001', 'L01', 'LYCEE Z', 'ALGER', '4002'), ('00003', '00001', 'C01', 'COLLEGE A', 'BLIDA', '4003')")
     End Sub
 
-    ' Job 2: the login opened by the main window refuses an empty field (that field's message) and
+    ' The login opened by the main window refuses an empty field (that field's message) and
     ' a wrong password, then lets the seeded user in; the main window shows the user's name.
     <Fact>
     Public Sub La_connexion_refuse_un_champ_vide_et_un_mauvais_mot_de_passe_puis_laisse_entrer()
@@ -98,7 +98,7 @@ Public Class CadreTests
         Assert.Equal("Admin", Nom)
     End Sub
 
-    ' Job 2: Annuler on the login ends the program.
+    ' Annuler on the login ends the program.
     <Fact>
     Public Sub Annuler_la_connexion_finit_le_programme()
         If Environment.GetEnvironmentVariable(Enfant) Is Nothing Then
@@ -139,7 +139,7 @@ Public Class CadreTests
         Assert.Equal({"selectionner un gestion"}, Messages)
     End Sub
 
-    ' Job 3: "Appiquer" copies the establishment, its ministry and the year into the main window.
+    ' "Appiquer" copies the establishment, its ministry and the year into the main window.
     ' The years offered are past 2019, so the main window's next load ends the program (trial
     ' check): the scenario runs in a child process, which prints what the main window shows.
     <Fact>
@@ -160,7 +160,7 @@ Public Class CadreTests
                                                                 End Sub))
     End Sub
 
-    ' Job 8: a year past 2019 given to the main window (as the selection dialog leaves it): its
+    ' A year past 2019 given to the main window (as the selection dialog leaves it): its
     ' load ends in the trial check, "Fin periode d'essai", and the program ends (child process).
     <Fact>
     Public Sub Une_annee_apres_2019_finit_le_programme_par_la_periode_d_essai()
@@ -180,7 +180,7 @@ Public Class CadreTests
         Console.WriteLine(FinAtteinte)
     End Sub
 
-    ' Job 4: the selection's Nouveau and Modifier open the establishment dialog; the saved rows
+    ' The selection's Nouveau and Modifier open the establishment dialog; the saved rows
     ' appear in the selection's lists when it closes. Modifier with nothing picked, and a save
     ' with an empty code, are refused.
     <Fact>
@@ -224,7 +224,7 @@ Public Class CadreTests
         Assert.Equal("L01/LYCEE B", Sql("SELECT Codification || '/' || Etablissement FROM Etablissements WHERE Identification = '00001'"))
     End Sub
 
-    ' Job 5: the establishment dialog's two buttons add and modify a ministry; the lists show it
+    ' The establishment dialog's two buttons add and modify a ministry; the lists show it
     ' when the ministry dialog closes. Modifier with no ministry picked, and an empty name, are
     ' refused.
     <Fact>
@@ -263,7 +263,7 @@ Public Class CadreTests
         Assert.Equal("SANTE PUBLIQUE", Sql("SELECT Minister FROM Ministers WHERE Identification = '00002'"))
     End Sub
 
-    ' Job 7: the main window's user button reopens the login, titled "Connecter", which lets the
+    ' The main window's user button reopens the login, titled "Connecter", which lets the
     ' seeded user in again.
     <Fact>
     Public Sub Changer_d_utilisateur_rouvre_la_connexion_qui_accepte_l_utilisateur()
@@ -281,7 +281,7 @@ Public Class CadreTests
         Assert.NotEqual(".", Lire(Function() Principale.EtiquetteId_Utilisateur.Text))
     End Sub
 
-    ' Job 8: for an establishment and a year, every grid is filled and the summary labels and tab
+    ' For an establishment and a year, every grid is filled and the summary labels and tab
     ' captions show the totals of that establishment: the year's amounts, earlier years as
     ' carry-over (Reliquat), other establishments and other years left out.
     <Fact>
