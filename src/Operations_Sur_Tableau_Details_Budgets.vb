@@ -115,8 +115,8 @@ Module Operations_Sur_Tableau_Details_Budgets
         ' that sub must run first.
         Dim Ligne As Integer
 
-        ' Column 5 holds the amount. In MSFlexGrid, alignment 7 is right-centre.
-        MicrosoftFlexGrid.set_ColAlignment(5, 7)
+        ' Column 5 holds the amount, aligned right-centre.
+        MicrosoftFlexGrid.set_ColAlignment(5, MSFlexGridLib.AlignmentSettings.flexAlignRightCenter)
 
         Ouvrir_Tableau_Details_Budgets_Filtrer(RequetteFilter)
 

@@ -91,7 +91,7 @@ Module Operations_Sur_Tableau_Details_Mondats_Budgetaires
                 'Pour chaque enregistrement dans la table , créer une ligne , ensuite tous les données de cette enregistrement sont écrites dans la ligne qui la suit.
                 RecordsetDetailsMondatsBudgetairesFiltrer.MoveNext()
                 MicrosoftFlexGrid.Row = index
-                MicrosoftFlexGrid.CellAlignment = 7 ' alignement au centre
+                MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter ' alignement au centre
             End While
         End If
         'Fermer le recordset
@@ -127,7 +127,7 @@ Module Operations_Sur_Tableau_Details_Mondats_Budgetaires
                 'Pour chaque enregistrement dans la table , créer une ligne , ensuite tous les données de cette enregistrement sont écrites dans la ligne qui la suit.
                 RecordsetUnDetailMondatBudgetaire.MoveNext()
                 MicrosoftFlexGrid.Row = index
-                MicrosoftFlexGrid.CellAlignment = 7 ' alignement au centre
+                MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter ' alignement au centre
             End While
         End If
         'Fermer le recordset

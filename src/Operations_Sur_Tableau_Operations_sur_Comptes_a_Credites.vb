@@ -75,7 +75,7 @@ Module Operations_Sur_Tableau_Operations_sur_Comptes_a_Credites
             ' results.
             MicrosoftFlexGrid.Rows = 1
         Else
-            ' Col stays at 4 while Row moves, so alignment value 7 is applied only to the Montant
+            ' Col stays at 4 while Row moves, so the alignment is applied only to the Montant
             ' cell of each new row, which it right-aligns and centres vertically.
             MicrosoftFlexGrid.Col = 4
             'Remplissage du Grid à partir des enregistrements de 'RecordsetOperationssurComptesaCreditesFiltrer'.
@@ -92,7 +92,7 @@ Module Operations_Sur_Tableau_Operations_sur_Comptes_a_Credites
                 MicrosoftFlexGrid.TextMatrix(i, 4) = Chaine_Montant(CStr(RecordsetOperationssurComptesaCreditesFiltrer.Fields("Montant").Value))
                 RecordsetOperationssurComptesaCreditesFiltrer.MoveNext()
                 MicrosoftFlexGrid.Row = i
-                MicrosoftFlexGrid.CellAlignment = 7
+                MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
            Loop
         End If
         RecordsetOperationssurComptesaCreditesFiltrer.Close()

@@ -114,7 +114,7 @@ Module Operations_Sur_Tableau_Recettes_Horts_Budgetaires
                     MicrosoftFlexGrid.TextMatrix(i, 4) = RecordsetRecettesHortsBudgetairesFiltrer.Fields("Recette").Value
                     MicrosoftFlexGrid.TextMatrix(i, 5) = RecordsetRecettesHortsBudgetairesFiltrer.Fields("DateSizer").Value
                     MicrosoftFlexGrid.TextMatrix(i, 6) = Chaine_Montant(CStr(Val(RecordsetRecettesHortsBudgetairesFiltrer.Fields("Montant").Value)))
-                    MicrosoftFlexGrid.ColAlignment(6) = 7
+                    MicrosoftFlexGrid.ColAlignment(6) = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
 
                 End If
 
@@ -163,7 +163,7 @@ Module Operations_Sur_Tableau_Recettes_Horts_Budgetaires
                 MicrosoftFlexGrid.TextMatrix(4, 1) = RecordsetUneRecetteHortBudgetaire.Fields("Recette").Value
                 MicrosoftFlexGrid.TextMatrix(5, 1) = RecordsetUneRecetteHortBudgetaire.Fields("DateSizer").Value
                 MicrosoftFlexGrid.TextMatrix(6, 1) = Chaine_Montant(RecordsetUneRecetteHortBudgetaire.Fields("Montant").Value)
-                MicrosoftFlexGrid.ColAlignment(1) = 7
+                MicrosoftFlexGrid.ColAlignment(1) = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
 
                 RecordsetUneRecetteHortBudgetaire.MoveNext()
 

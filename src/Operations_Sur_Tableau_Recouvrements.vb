@@ -117,9 +117,9 @@ Module Operations_Sur_Tableau_Recouvrements
 
             RecordsetRecouvrementsFiltrer.MoveNext()
             MicrosoftFlexGrid.Row = i
-            ' 7 is the value of flexAlignRightCenter, the same alignment given to the amount
+            ' The same alignment as the one given to the amount
             ' column above; it applies to the current cell of row i.
-            MicrosoftFlexGrid.CellAlignment = 7
+            MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
         End While
 
         'Fermer le Tableau "Recouvrements"
@@ -183,7 +183,7 @@ Module Operations_Sur_Tableau_Recouvrements
 
             RecordsetRecouvrementsFiltrer.MoveNext()
             MicrosoftFlexGrid.Row = i
-            MicrosoftFlexGrid.CellAlignment = 7
+            MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
         End While
 
         'Fermer le Tableau "Recouvrements"

@@ -133,7 +133,7 @@ Module Operations_Sur_Tableau_Titres_Annulations
                 ' Ligne still points at the row just written, even though the recordset has
                 ' already moved on.
                 MicrosoftFlexGrid.Row = Ligne
-                MicrosoftFlexGrid.CellAlignment = 7
+                MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
             End While
         End If
         RecordsetTitresAnnulationsFiltrer.Close()

@@ -124,15 +124,14 @@ Module Operations_Sur_Tableau_Titres_Perceptions_Emis
                     MicrosoftFlexGrid.TextMatrix(i, 7) = Chaine_Montant(Recouvrement_Un_Titre_de_Perception_Emis(RecordsetTitresPerceptionsEmisFiltrer.Fields("Identification").Value) + Reduction_Titre_Perception_Emis(RecordsetTitresPerceptionsEmisFiltrer.Fields("Identification").Value))
                     MicrosoftFlexGrid.TextMatrix(i, 8) = Chaine_Montant(RecordsetTitresPerceptionsEmisFiltrer.Fields("Montant").Value - Recouvrement_Un_Titre_de_Perception_Emis(RecordsetTitresPerceptionsEmisFiltrer.Fields("Identification").Value) - Reduction_Titre_Perception_Emis(RecordsetTitresPerceptionsEmisFiltrer.Fields("Identification").Value))
                     ' CellAlignment acts on the current Row and Col, so both must be set before
-                    ' each assignment. The value 7 is the FlexGrid right-center alignment used for
-                    ' the amount columns.
+                    ' each assignment.
                     MicrosoftFlexGrid.Row = i
                     MicrosoftFlexGrid.Col = 6
-                    MicrosoftFlexGrid.CellAlignment = 7
+                    MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
                     MicrosoftFlexGrid.Col = 7
-                    MicrosoftFlexGrid.CellAlignment = 7
+                    MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
                     MicrosoftFlexGrid.Col = 8
-                    MicrosoftFlexGrid.CellAlignment = 7
+                    MicrosoftFlexGrid.CellAlignment = MSFlexGridLib.AlignmentSettings.flexAlignRightCenter
                 End If
                 RecordsetTitresPerceptionsEmisFiltrer.MoveNext()
             End While
