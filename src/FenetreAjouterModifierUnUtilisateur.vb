@@ -103,7 +103,6 @@ Public Class FenetreAjouterModifierUnUtilisateur
     ''' </summary>
     Private Sub BoutonEnregistrer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoutonEnregistrer.Click
         ' declaration des variable pour le test
-        Dim Boolouu As Boolean = True
         Dim champ_valides As Boolean
         Dim message_resultat As String = ""
         ' These texts are the same as the help texts shown on focus, so the message box repeats
@@ -129,8 +128,7 @@ Public Class FenetreAjouterModifierUnUtilisateur
             Case False
                 champ_valide_comfimation_motdepasse_utilisateur = False
                 message_resultat = champ_comfimation_motdepasse_utilisateur
-            ' Boolouu is never changed from True, so this branch is the same as Case True.
-            Case Boolouu
+            Case True
                 champ_valide_comfimation_motdepasse_utilisateur = True
         End Select
 
@@ -139,7 +137,7 @@ Public Class FenetreAjouterModifierUnUtilisateur
             Case False
                 champ_valide_motdepasse_utilisateur = False
                 message_resultat = champ_motdepasse_utilisateur
-            Case Boolouu
+            Case True
                 champ_valide_motdepasse_utilisateur = True
         End Select
 
@@ -148,7 +146,7 @@ Public Class FenetreAjouterModifierUnUtilisateur
             Case False
                 champ_valide_prenom_utilisateur = False
                 message_resultat = champ_prenom_utilisateur
-            Case Boolouu
+            Case True
                 champ_valide_prenom_utilisateur = True
         End Select
 
@@ -157,7 +155,7 @@ Public Class FenetreAjouterModifierUnUtilisateur
             Case False
                 champ_valide_nom_utilisateur = False
                 message_resultat = champ_nom_utilisateur
-            Case Boolouu
+            Case True
                 champ_valide_nom_utilisateur = True
         End Select
 
@@ -166,7 +164,7 @@ Public Class FenetreAjouterModifierUnUtilisateur
             Case False
                 champ_valide_identification_utilisateur = False
                 message_resultat = champ_identification_utilisateur
-            Case Boolouu
+            Case True
                 champ_valide_identification_utilisateur = True
         End Select
 
