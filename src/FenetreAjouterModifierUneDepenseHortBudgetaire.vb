@@ -360,12 +360,12 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
         Dim TexteControleIdnificateurEtablissement As String = "Identificateur etablissement auto. importer par le system"
         Dim TexteControleNomEtablissement As String = "Identificateur Depense auto. calculer par le system"
         '**** Etape 2: controle les donnees par controle de variable 
-        Dim Controler_Montant As Double = Val(EtiquetteMontant.Text)
-        Dim Controler_Montant_Comparer As Double = Val(EtiquetteMontant.Text)
-        ' Both bounds passed to Texte_Chifre are the same value, the revenue amount shown in
-        ' EtiquetteMontant. Val reads the leading number with a period as decimal separator
-        ' whatever the culture, so "1500.50" gives 1500.5 and "1500 DA" gives 1500.
-        Controle = Texte_Chifre(ZoneTexteMontantDepense.Text, Controler_Montant, Controler_Montant, True, True).Juste
+        ' The expense may spend from 0.01 up to what its revenue has left: the revenue amount shown
+        ' in EtiquetteMontant less what other expenses already spent from it.
+        Dim Controler_Montant As Double = Val(EtiquetteMontant.Text) - Recette_Hort_Budget_Depense(EtiquetteID_Recette.Text)
+        Dim Controler_Montant_Comparer As Double = Val(0.01)
+        If InStr(EtiquetteFenetre.Text, "Modifier") > 0 AndAlso Charger_Une_Depense_Hort_Budgetaire(EtiquetteIdentification.Text) AndAlso DepenseHortBudgetaireCharger.ID_Recette = EtiquetteID_Recette.Text Then Controler_Montant += DepenseHortBudgetaireCharger.MontantDepense
+        Controle = Texte_Chifre(ZoneTexteMontantDepense.Text, Controler_Montant, Controler_Montant_Comparer, True, True).Juste
         Select Case Controle
             Case False
                 Controle_Juste_ListMontantDepense = False
@@ -461,8 +461,8 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
                 Controle_Juste_ListCodification = True
         End Select
 
-        ' Reads the revenue amount from the same label used for the bounds of the expense check at
-        ' the top.
+        ' Reads the revenue amount from the same label that gives the upper bound of the expense
+        ' check at the top.
         Dim Controler_Montant_Recette As Double = Val(EtiquetteMontant.Text)
         Dim Controler_Montant_Recette_ComnpletVide As Double = Val(EtiquetteMontant.Text)
         ' The revenue amount is checked against its own value as both bounds.
@@ -631,8 +631,8 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
         sql = "Select * From Recettes_Horts_Budgetaires Where ID_Etablissement Like '" & Replace(EtiquetteID_Etablissement.Text, "'", "''") & "' And ID_Rubrique LIKE '" & Replace(EtiquetteID_Rubrique.Text, "'", "''") & "'"
         Call Filtere_TABLEAU_Recettes_Horts_Budgetaires_Sur_Liste_Zone_Texte(ListeZoneTexteID_Recettes, ListeZoneTexteRecettes, sql)
         ' In modify mode the expense's own revenue, already spent by this expense, stays in the list
-        ' so that it can be picked again and the list checks at save time pass.
-        If InStr(EtiquetteFenetre.Text, "Modifier") > 0 AndAlso Charger_Une_Depense_Hort_Budgetaire(EtiquetteIdentification.Text) AndAlso DepenseHortBudgetaireCharger.ID_Rubrique = EtiquetteID_Rubrique.Text AndAlso Charger_Une_Recette_Hort_Budgetaire(DepenseHortBudgetaireCharger.ID_Recette) Then
+        ' (once) so that it can be picked again and the list checks at save time pass.
+        If InStr(EtiquetteFenetre.Text, "Modifier") > 0 AndAlso Charger_Une_Depense_Hort_Budgetaire(EtiquetteIdentification.Text) AndAlso DepenseHortBudgetaireCharger.ID_Rubrique = EtiquetteID_Rubrique.Text AndAlso Not ListeZoneTexteID_Recettes.Items.Contains(DepenseHortBudgetaireCharger.ID_Recette) AndAlso Charger_Une_Recette_Hort_Budgetaire(DepenseHortBudgetaireCharger.ID_Recette) Then
             ListeZoneTexteID_Recettes.Items.Add(RecetteHortBudgetaireCharger.Identification)
             ListeZoneTexteRecettes.Items.Add(RecetteHortBudgetaireCharger.Recette)
         End If
@@ -660,8 +660,8 @@ Public Class FenetreAjouterModifierUneDepenseHortBudgetaire
         ' form. Today lies inside the 90-day span checked at save time.
         ZoneTexteDateSizer.Text = Date.Today()
 
-        ' The amount is prefilled with the revenue amount, the same value the amount check at save
-        ' time uses for both bounds.
+        ' The amount is prefilled with the revenue amount, the most that the amount check at save
+        ' time lets an expense spend from a revenue that nothing has spent from yet.
         ZoneTexteMontantDepense.Text = EtiquetteMontant.Text
 
     End Sub

@@ -185,7 +185,7 @@ Public Class HorsBudgetTests
         Assert.Equal(1L, Sql("SELECT COUNT(*) FROM Depenses_Horts_Budgetaires"))
     End Sub
 
-    ' The expense spends its whole revenue, on a date within the last 90 days.
+    ' The expense spends from 0.01 up to what its revenue has left, on a date within the last 90 days.
     <Fact>
     Public Sub Une_depense_hors_montant_ou_hors_delai_est_refusee()
         UneRecette()
@@ -194,14 +194,26 @@ Public Class HorsBudgetTests
                  Repondre(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
                                                                                    F.ListeZoneTexteRubriques.SelectedIndex = 0
                                                                                    F.ListeZoneTexteRecettes.SelectedIndex = 0
-                                                                                   F.ZoneTexteMontantDepense.Text = "1000"
+                                                                                   F.ZoneTexteMontantDepense.Text = "2000"
                                                                                    F.BoutonEnregistrer.PerformClick()
-                                                                                   F.ZoneTexteMontantDepense.Text = "1500"
+                                                                                   F.ZoneTexteMontantDepense.Text = "1000"
                                                                                    F.ZoneTexteDateSizer.Text = CStr(Date.Today.AddDays(-91))
                                                                                    F.BoutonEnregistrer.PerformClick()
-                                                                                   F.BoutonAnnuler.PerformClick()
+                                                                                   F.ZoneTexteDateSizer.Text = CStr(Date.Today)
+                                                                                   F.BoutonEnregistrer.PerformClick()
                                                                                End Sub))
         Assert.Equal({"Taper le montant de recette", "Taper la date de sizerDate minimal"}, Messages)
-        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM Depenses_Horts_Budgetaires"))
+        ' Of 1500, 500 are left: 600 is refused, 500 is spent.
+        Executer(Sub() Fenetres.FenetreGestionBudgetEtablissementsPublics.BoutonNouveauDepenseHortBudget.PerformClick(),
+                 Repondre(Of FenetreAjouterModifierUneDepenseHortBudgetaire)(Sub(F)
+                                                                                   F.ListeZoneTexteRubriques.SelectedIndex = 0
+                                                                                   F.ListeZoneTexteRecettes.SelectedIndex = 0
+                                                                                   F.ZoneTexteMontantDepense.Text = "600"
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                                   F.ZoneTexteMontantDepense.Text = "500"
+                                                                                   F.BoutonEnregistrer.PerformClick()
+                                                                               End Sub))
+        Assert.Equal({"Taper le montant de recette"}, Messages)
+        Assert.Equal(1500.0, Sql("SELECT SUM(MontantDepense) FROM Depenses_Horts_Budgetaires"))
     End Sub
 End Class
