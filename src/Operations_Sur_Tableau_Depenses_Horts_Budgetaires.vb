@@ -223,7 +223,7 @@ Module Operations_Sur_Tableau_Depenses_Horts_Budgetaires
                 ' index-aligned, which
                 ' Synchroniser_Listes_Zone_de_Texte_Depenses_Horts_Budgetaires needs.
                 ListeZoneTexteID_Champs.Items.Add(RecordsetDepensesHortsBudgetairesFiltrer.Fields("Identification").Value)
-                ListeZoneTexteChamps.Items.Add(RecordsetDepensesHortsBudgetairesFiltrer.Fields("").Value)
+                ListeZoneTexteChamps.Items.Add(RecordsetDepensesHortsBudgetairesFiltrer.Fields("ID_Recette").Value)
                 RecordsetDepensesHortsBudgetairesFiltrer.MoveNext()
             Loop
         End If
@@ -444,7 +444,7 @@ Module Operations_Sur_Tableau_Depenses_Horts_Budgetaires
     Function Rechercher_La_Depense_Hort_Budgetaire_Court(ByVal TexteaChercher As String) As Boolean
         Dim RequetteFilter As String = "Select * " & _
                                                                   "From Depenses_Horts_Budgetaires " & _
-                                                                  "Where  Like '" & Replace(TexteaChercher, "'", "''") & "%'"
+                                                                  "Where ID_Recette Like '" & Replace(TexteaChercher, "'", "''") & "%'"
         Ouvrir_Tableau_Depenses_Horts_Budgetaires_Filtrer(RequetteFilter)
         If RecordsetDepensesHortsBudgetairesFiltrer.EOF = True Then
             Rechercher_La_Depense_Hort_Budgetaire_Court = False
@@ -456,7 +456,7 @@ Module Operations_Sur_Tableau_Depenses_Horts_Budgetaires
             ' After that only a strictly shorter value replaces them, so on a tie the earlier row
             ' wins.
             While RecordsetDepensesHortsBudgetairesFiltrer.EOF = False
-                LongueurTexte = Len(RecordsetDepensesHortsBudgetairesFiltrer.Fields("").Value)
+                LongueurTexte = Len(RecordsetDepensesHortsBudgetairesFiltrer.Fields("ID_Recette").Value)
                 Select Case Longueur
                     ' A value of length 0 leaves Longueur at 0, so the next row sets the reference
                     ' again and takes over.
@@ -468,7 +468,7 @@ Module Operations_Sur_Tableau_Depenses_Horts_Budgetaires
                     Case Longueur
                     Case Is < Longueur
                         DernierID = CStr(RecordsetDepensesHortsBudgetairesFiltrer.Fields("Identification").Value)
-                        Longueur = Len(RecordsetDepensesHortsBudgetairesFiltrer.Fields("").Value)
+                        Longueur = Len(RecordsetDepensesHortsBudgetairesFiltrer.Fields("ID_Recette").Value)
                     Case Is > Longueur
                 End Select
                 RecordsetDepensesHortsBudgetairesFiltrer.MoveNext()

@@ -219,7 +219,7 @@ Module Operations_Sur_Tableau_Operations_sur_Comptes_a_Credites
                 ' Both lists receive one item per record in the same order. Synchroniser relies on
                 ' this to match the two lists by index.
                 ListeZoneTexteID_Champs.Items.Add(RecordsetOperationssurComptesaCreditesFiltrer.Fields("Identification").Value)
-                ListeZoneTexteChamps.Items.Add(RecordsetOperationssurComptesaCreditesFiltrer.Fields("").Value)
+                ListeZoneTexteChamps.Items.Add(RecordsetOperationssurComptesaCreditesFiltrer.Fields("ID_Mondat").Value)
                 RecordsetOperationssurComptesaCreditesFiltrer.MoveNext()
             Loop
         End If

@@ -363,7 +363,7 @@ Module Operations_Sur_Tableau_Recouvrements
             ListeZoneTexteID_Champs.Items.Add(RecordsetRecouvrementsFiltrer.Fields("Identification").Value)
             ' Both lists are filled in the same order, so item k of one matches item k of the
             ' other; Synchroniser_Listes_Zone_de_Texte_Recouvrements relies on that pairing.
-            ListeZoneTexteChamps.Items.Add(RecordsetRecouvrementsFiltrer.Fields("TitrePerceptionEmis").Value)
+            ListeZoneTexteChamps.Items.Add(RecordsetRecouvrementsFiltrer.Fields("ID_TitrePerceptionEmis").Value)
 
             RecordsetRecouvrementsFiltrer.MoveNext()
         End While

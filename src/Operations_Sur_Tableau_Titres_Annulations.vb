@@ -253,7 +253,7 @@ Module Operations_Sur_Tableau_Titres_Annulations
                 ' Both lists are filled in the same record order, which keeps the index pairing
                 ' that Synchroniser_Listes_Zone_de_Texte_Titres_Annulations relies on.
                 ListeZoneTexteID_Champs.Items.Add(RecordsetTitresAnnulationsFiltrer.Fields("Identification").Value)
-                ListeZoneTexteChamps.Items.Add(RecordsetTitresAnnulationsFiltrer.Fields("").Value)
+                ListeZoneTexteChamps.Items.Add(RecordsetTitresAnnulationsFiltrer.Fields("ID_TitrePerceptionEmis").Value)
                 RecordsetTitresAnnulationsFiltrer.MoveNext()
             End While
         End If
@@ -486,14 +486,14 @@ Module Operations_Sur_Tableau_Titres_Annulations
         Dim LengeElementaire As Integer
 
         ' The trailing % turns the Like test into a prefix match.
-        Requette = "Select * From Titres_Annulations Where  Like '" & Replace(TexteaChercher, "'", "''") & "%'"
+        Requette = "Select * From Titres_Annulations Where ID_TitrePerceptionEmis Like '" & Replace(TexteaChercher, "'", "''") & "%'"
         Call Ouvrir_Tableau_Titres_Annulations_Filtrer(Requette)
         If RecordsetTitresAnnulationsFiltrer.EOF Then
             Rechercher_Le_Titre_Annulation_Court = False
         Else
             TexteCourt = ""
             While Not RecordsetTitresAnnulationsFiltrer.EOF
-                LengeElementaire = Len(RecordsetTitresAnnulationsFiltrer.Fields("").Value)
+                LengeElementaire = Len(RecordsetTitresAnnulationsFiltrer.Fields("ID_TitrePerceptionEmis").Value)
                 ' A length of 0 means nothing has been kept yet, so the first row seeds the
                 ' current shortest.
                 Select Case LengeTexteCourt
@@ -507,7 +507,7 @@ Module Operations_Sur_Tableau_Titres_Annulations
                     Case LengeTexteCourt
                     Case Is < LengeTexteCourt
                         TexteCourt = RecordsetTitresAnnulationsFiltrer.Fields("Identification").Value
-                        LengeTexteCourt = Len(RecordsetTitresAnnulationsFiltrer.Fields("").Value)
+                        LengeTexteCourt = Len(RecordsetTitresAnnulationsFiltrer.Fields("ID_TitrePerceptionEmis").Value)
                     Case Is > LengeTexteCourt
                 End Select
                 RecordsetTitresAnnulationsFiltrer.MoveNext()

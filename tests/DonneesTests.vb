@@ -53,4 +53,27 @@ Public Class DonneesTests
         Ajouter_Un_Budget(UnBudget(1000))
         Assert.ThrowsAny(Of Exception)(Sub() Afficher_Tableau_Budgets_Filtrer("Select Identification From Budgets", New AxMSFlexGridLib.AxMSFlexGrid))
     End Sub
+
+    ' The combo lists and the prefix searches of the tables without a name column read the parent
+    ' id beside each row: the title, the revenue or the order.
+    <Fact>
+    Public Sub Les_listes_et_recherches_lisent_l_identifiant_du_parent()
+        Sql("INSERT INTO Recouvrements (Identification, ID_Etablissement, ID_TitrePerceptionEmis, DateRecouvrement, Montant) VALUES ('00001', '00001', '00007', '2019-03-04', 400)")
+        Sql("INSERT INTO Titres_Annulations VALUES ('00001', '00012', 1, '2019-03-04', 300), ('00002', '0001', 2, '2019-03-04', 100)")
+        Sql("INSERT INTO Depenses_Horts_Budgetaires VALUES ('00001', '00001', '2019', '2019-06-01', 150, '00001', '00003')")
+        Sql("INSERT INTO Operations_sur_Comptes_a_Credites VALUES ('00001', '00001', '00002', '00001', 1500)")
+        Dim Identifiants As New ComboBox, Champs As New ComboBox
+        Filtere_TABLEAU_Recouvrements_Sur_Liste_Zone_Texte(Identifiants, Champs, "Select * From Recouvrements")
+        Assert.Equal("00007", Champs.Items(0))
+        Filtere_TABLEAU_Titres_Annulations_Sur_Liste_Zone_Texte(Identifiants, Champs, "Select * From Titres_Annulations")
+        Assert.Equal("00012 0001", Champs.Items(0) & " " & Champs.Items(1))
+        Filtere_TABLEAU_Depenses_Horts_Budgetaires_Sur_Liste_Zone_Texte(Identifiants, Champs, "Select * From Depenses_Horts_Budgetaires")
+        Assert.Equal("00003", Champs.Items(0))
+        Filtere_TABLEAU_Operations_sur_Comptes_a_Credites_Sur_Liste_Zone_Texte(Identifiants, Champs, "Select * From Operations_sur_Comptes_a_Credites")
+        Assert.Equal("00002", Champs.Items(0))
+        Assert.True(Rechercher_Le_Titre_Annulation_Court("000"))
+        Assert.Equal("00002", TitreAnnulationCourt)
+        Assert.True(Rechercher_La_Depense_Hort_Budgetaire_Court("0000"))
+        Assert.False(Rechercher_La_Depense_Hort_Budgetaire_Court("1"))
+    End Sub
 End Class

@@ -82,8 +82,7 @@ CREATE TABLE Recouvrements (
     ID_Etablissement       TEXT COLLATE NOCASE,
     ID_TitrePerceptionEmis TEXT COLLATE NOCASE,
     DateRecouvrement       DATE,
-    Montant                REAL,
-    TitrePerceptionEmis    TEXT COLLATE NOCASE
+    Montant                REAL
 );
 
 CREATE TABLE Titres_Annulations (
