@@ -7,8 +7,8 @@ Module Operations_Sur_Tableau_Mandats_Journees
     '===========================Structure Mandat Journee==================================
     Structure MandatJournee
         Dim Identification As String
-        Dim ID_Mandat As Date
-        Dim ID_Journee As Double
+        Dim ID_Mandat As String
+        Dim ID_Journee As String
     End Structure
     '
     '===========================Variable Mandat Journee==========================================

@@ -587,9 +587,7 @@ Module Operations_Sur_Tableau_Recettes_Horts_Budgetaires
 
         Else
 
-            ' The found case writes EtiquetteIdentification while the empty case writes
-            ' EtiquetteID_Recette. The window passed in must expose both.
-            FenetreSelectionner.EtiquetteIdentification.Text = RecordsetUneRecetteHortBudgetaire.Fields("Identification").Value
+            FenetreSelectionner.EtiquetteID_Recette.Text = RecordsetUneRecetteHortBudgetaire.Fields("Identification").Value
             FenetreSelectionner.EtiquetteID_Rubrique.Text = RecordsetUneRecetteHortBudgetaire.Fields("ID_Rubrique").Value
             FenetreSelectionner.EtiquetteID_Etablissement.Text = RecordsetUneRecetteHortBudgetaire.Fields("ID_Etablissement").Value
             FenetreSelectionner.EtiquetteGestion.Text = RecordsetUneRecetteHortBudgetaire.Fields("Gestion").Value

@@ -76,4 +76,19 @@ Public Class DonneesTests
         Assert.True(Rechercher_La_Depense_Hort_Budgetaire_Court("0000"))
         Assert.False(Rechercher_La_Depense_Hort_Budgetaire_Court("1"))
     End Sub
+
+    ' An order-day link holds two text ids; a revenue selected into the expense dialog fills its
+    ' revenue label and leaves the expense's own id alone.
+    <Fact>
+    Public Sub Les_identifiants_charges_restent_du_texte_a_leur_place()
+        Sql("INSERT INTO Mandats_Journees VALUES ('00001', '00004', '00002')")
+        Assert.True(Charger_Un_Mandat_Journee("00001"))
+        Assert.Equal({"00004", "00002"}, {MandatJourneeCharger.ID_Mandat, MandatJourneeCharger.ID_Journee})
+        Sql("INSERT INTO Recettes_Horts_Budgetaires VALUES ('00003', '00001', '00001', '2019', 'DON', '05/03/2019', 1500)")
+        Dim F As New FenetreAjouterModifierUneDepenseHortBudgetaire
+        F.EtiquetteIdentification.Text = "00009"
+        Assert.True(Selection_Une_Recette_Hort_Budgetaire("00003", F))
+        Assert.Equal({"00003", "00009"}, {F.EtiquetteID_Recette.Text, F.EtiquetteIdentification.Text})
+        F.Dispose()
+    End Sub
 End Class
